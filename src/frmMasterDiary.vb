@@ -369,13 +369,13 @@ Public Class frmMasterDiary
 			mintMasterDiarySize = Value
 			' A value other than the three sizes keeps the previous minimums.
 			Select Case CShort(mintMasterDiarySize)
-				Case sseMasterDiarySize.Large
+				Case sseMasterDiarySize.dysLarge
 					mintMinWidth = 1000
 					mintMinHeight = 775
-				Case sseMasterDiarySize.Medium
+				Case sseMasterDiarySize.dysMedium
 					mintMinWidth = 840
 					mintMinHeight = 650
-				Case sseMasterDiarySize.Small
+				Case sseMasterDiarySize.dysSmall
 					mintMinWidth = 710
 					mintMinHeight = 540
 			End Select

@@ -15,6 +15,7 @@ Public Class frmMasterMessage
 	''' </summary>
 	Private Sub Me_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
+		Me.Text = mstrFormCaption
 		lblAppName.Text = mstrFormAppName
 		lblAppBuild.Text = mstrFormAppBuild
 		' The three logos share the bottom-left corner and overlap when more than one is visible.

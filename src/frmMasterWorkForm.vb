@@ -394,29 +394,29 @@ Public Class frmMasterWorkForm
             ' A value not listed here leaves the previous minimums in place.
             Select Case value
 
-                Case sseMasterWorkFormSize.VeryLarge
+                Case sseMasterWorkFormSize.wfsLarge
                     mintMinWidth = 1000
                     mintMinHeight = 775
-                Case sseMasterWorkFormSize.Large
+                Case sseMasterWorkFormSize.wfsMedium
                     mintMinWidth = 840
                     mintMinHeight = 650
-                Case sseMasterWorkFormSize.Small
+                Case sseMasterWorkFormSize.wfsSmall
                     mintMinWidth = 710
                     mintMinHeight = 540
-                Case sseMasterWorkFormSize.A4Portrait_TopBits
+                Case sseMasterWorkFormSize.wfsFenbeNix
                     mintMinWidth = 972
                     mintMinHeight = 684
                 ' Both A4 sizes share one minimum.
-                Case sseMasterWorkFormSize.A4Portrait, sseMasterWorkFormSize.A4Landscape
+                Case sseMasterWorkFormSize.wfsFenbeNixWide
                     mintMinWidth = 1040
                     mintMinHeight = 684
-                Case sseMasterWorkFormSize.A3Landscape_TopBits
+                Case sseMasterWorkFormSize.wfsFenbeNixWider
                     mintMinWidth = 1180
                     mintMinHeight = 684
-                Case sseMasterWorkFormSize.A3Landscape
+                Case sseMasterWorkFormSize.wfsFenbeNixVeryWide
                     mintMinWidth = 1260
                     mintMinHeight = 684
-                Case sseMasterWorkFormSize.Scaled_GML
+                Case sseMasterWorkFormSize.wfsFenbeNixWideAndTall
                     mintMinWidth = 1024
                     mintMinHeight = 784
             End Select

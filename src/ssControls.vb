@@ -266,7 +266,7 @@ Public Class ssControls
             If t = 0 Then
                 dtThis = Convert.ToDateTime("01/01/2000 " & Format(Date.Now, "HH:mm"))
                 If Not ssDatesAndTimes.ssDate1IsBeforeDate2(dtStartTime, dtThis) Then
-                    t = b
+                    t = ctlToPop.Items.Count - 1
                 End If
             End If
             b += 1
@@ -1372,7 +1372,7 @@ Public Class ssControls
 
     Public Shared Sub PositionCursorAtStartOfTextBox(ByVal ctlTxt As TextBox)
         'Purpose: self-explanatory
-        ctlTxt.SelectionStart = 1
+        ctlTxt.SelectionStart = 0
     End Sub
 
     Public Shared Sub PositionCursorAtEndOfTextBox(ByVal ctlTxt As TextBox)
@@ -1862,12 +1862,12 @@ Public Class ssControls
         Dim dt As Data.DataTable
         dt = cbo.DataSource
         For i = 0 To cbo.Items.Count - 1
-            If cbo.Value(i) = strText Then
+            If cbo.Items(i).ToString = strText Then
                 cbo.Value = cbo.Items(i).ToString
                 Exit For
             Else
                 If blnLeft Then
-                    If ssStrings.ssLeftOfChar(cbo.Value(i), ":") = strText Then
+                    If ssStrings.ssLeftOfChar(cbo.Items.Item(i).ToString, ":") = strText Then
                         cbo.Value = cbo.Items.Item(i)
                         Exit For
                     End If
@@ -2118,7 +2118,7 @@ Public Class ssControls
                 ' SelectedValue is read one item at a time in single-selection mode. The list then
                 ' ends in MultiSimple mode with its saved selections reselected by display text.
                 ctlList.SelectionMode = SelectionMode.One
-                For i = 0 To UBound(intList)
+                For i = 0 To shtN
                     .SetSelected(CType(intList(i).ToString, Integer), True)
                     If blnForInClause Then
                         If Not blnValuesAreNumeric Then
@@ -2726,6 +2726,7 @@ NextI:
         ' Purpose: removes the sort indicator from the last sorting column and clears the sorter
         If Not chLastSortingCol Is Nothing Then
             chLastSortingCol.Text = chLastSortingCol.Text.Substring(2)
+            chLastSortingCol = Nothing
             lvToSort.ListViewItemSorter = Nothing
         End If
     End Sub
@@ -3046,16 +3047,17 @@ NextI:
         Dim i As Int32
         With ctlDGV
             i = .CurrentCell.RowIndex
+            Dim rowMoved As DataGridViewRow = .Rows(i)
             If blnUp Then
                 If i = 0 Then Exit Sub
-                .Rows.Remove(.Rows(i))
-                .Rows.Insert(i - 1, .Rows(i))
+                .Rows.Remove(rowMoved)
+                .Rows.Insert(i - 1, rowMoved)
                 .Refresh()
                 .Focus()
             Else
                 If i = .Rows.Count - 1 Then Exit Sub
-                .Rows.Remove(.Rows(i))
-                .Rows.Insert(i + 1, .Rows(i))
+                .Rows.Remove(rowMoved)
+                .Rows.Insert(i + 1, rowMoved)
                 .Refresh()
                 .Focus()
             End If

@@ -22,11 +22,11 @@ Public Class ssDatesAndTimes
         dtYearFourth = DateAdd(DateInterval.Day, 3, dtYearWeekStart)
 
         'see if the week start years match:
-        If DatePart(DateInterval.Year, dtYearFourth) = DatePart(DateInterval.Year, dtStart) Then
+        If DatePart(DateInterval.Year, dtYearFourth) = DatePart(DateInterval.Year, dtIn) Then
             intOffset = 0
         Else
-            ' One is subtracted when the year of the first week's fourth day differs from the year
-            ' of dtIn's own week start. A first week with three or fewer days in the new year then
+            ' One is subtracted when the year of the first week's fourth day differs from dtIn's
+            ' year. A first week with three or fewer days in the new year then
             ' does not count as week 1.
             intOffset = -1
         End If
@@ -248,14 +248,14 @@ Public Class ssDatesAndTimes
 
         ' DateSerial rolls a day past the month's end into the next month. 31 Mar 2023 asks for
         ' day 31 of February, which is 3 Mar 2023.
-        ssDeductOneMonth = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) - 1, Day(CDate(dtIn)))
+        ssDeductOneMonth = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) - 1, DateAndTime.Day(CDate(dtIn)))
 
     End Function
 
     Public Shared Function ssDeductNoOfMonths(ByRef dtIn As Object, ByVal intMonths As Short) As Date
 
         ' A negative intMonths moves forward instead. The day rolls over as in ssDeductOneMonth.
-        ssDeductNoOfMonths = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) - intMonths, Day(CDate(dtIn)))
+        ssDeductNoOfMonths = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) - intMonths, DateAndTime.Day(CDate(dtIn)))
 
     End Function
 
@@ -265,7 +265,7 @@ Public Class ssDatesAndTimes
 
         If IsDate(dtIn) Then
             ' 31 Jan 2023 asks for day 31 of February, which gives 3 Mar 2023.
-            ssAddOneMonth = DateSerial(Year(dtIn), Month(dtIn) + 1, Day(dtIn))
+            ssAddOneMonth = DateSerial(Year(dtIn), Month(dtIn) + 1, DateAndTime.Day(dtIn))
         End If
 
     End Function
@@ -278,7 +278,7 @@ Public Class ssDatesAndTimes
 
     Public Shared Function ssAddNoOfMonths(ByRef dtIn As Object, ByVal intMonths As Short) As Date
 
-        ssAddNoOfMonths = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) + intMonths, Day(CDate(dtIn)))
+        ssAddNoOfMonths = DateSerial(Year(CDate(dtIn)), Month(CDate(dtIn)) + intMonths, DateAndTime.Day(CDate(dtIn)))
 
     End Function
 
@@ -315,8 +315,8 @@ Public Class ssDatesAndTimes
                 intMonthsToDeduct = 2
         End Select
 
-        'Same day in the first month of the quarter:
-        ssFirstDayOfThisQuarter = ssDeductNoOfMonths(dtIn, intMonthsToDeduct)
+        'First day of dtIn's month, moved to the first month of the quarter:
+        ssFirstDayOfThisQuarter = ssDeductNoOfMonths(ssFirstOfThisMonth(dtIn), intMonthsToDeduct)
 
         'First of that month:
         ssFirstDayOfThisQuarter = ssFirstOfThisMonth(ssFirstDayOfThisQuarter)
@@ -356,8 +356,8 @@ Public Class ssDatesAndTimes
                 intMonthsToAdd = 0
         End Select
 
-        'Same day in the last month of the quarter:
-        ssLastDayOfThisQuarter = ssAddNoOfMonths(dtIn, intMonthsToAdd)
+        'First day of dtIn's month, moved to the last month of the quarter:
+        ssLastDayOfThisQuarter = ssAddNoOfMonths(ssFirstOfThisMonth(dtIn), intMonthsToAdd)
 
         'End of that month:
         ssLastDayOfThisQuarter = ssEndOfThisMonth(ssLastDayOfThisQuarter)

@@ -245,8 +245,8 @@ Public Class ssFileServices
 
         strTestfile = strFolder & "Test" & ssNumbers.ssRandomNumber(1, 20000).ToString & ".txt"
         Try
-            If ssCreateFile(strTestfile) Then ssDeleteFile(strTestfile)
-            blnReturn = True
+            blnReturn = ssCreateFile(strTestfile)
+            If blnReturn Then ssDeleteFile(strTestfile)
         Catch objException
             blnReturn = False
         End Try

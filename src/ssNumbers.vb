@@ -89,8 +89,8 @@ Public Class ssNumbers
             Case "0", "1", "2", "3", "4"
                 strHundreds = strHundreds
             Case "5", "6", "7", "8", "9"
-                ' Str adds a leading space here, which Val ignores when it reads strReconstitute.
-                strHundreds = Str(Val(strHundreds) + 1)
+                ' Counted in whole hundredths, so the carry reaches the units: 2.995 gives 3.
+                Return (Val(strBeforePoint & strHundreds) + Math.Sign(dblIn)) / 100
         End Select
 
         Dim strReconstitute As String = strBeforePoint & "." & strHundreds
@@ -135,7 +135,7 @@ Public Class ssNumbers
     ''' </summary>
     Public Shared Function ssAvoidFloatingPointIssues(ByVal dblIn As Double, Optional ByVal intPrecision As Short = 2) As Double
         Dim dblResult As Double = 0
-        Dim dblFloor As Double = dblIn Mod 1 'Isolate digits after point
+        Dim dblFloor As Double = Math.Abs(dblIn Mod 1) 'Isolate digits after point
 
         Select Case intPrecision
             Case 1
@@ -260,7 +260,8 @@ Public Class ssNumbers
 
     Public Shared Function ssRoundUp(ByVal dblIn As Double, ByVal intDPs As Short) As Double
         ' For example, (2.301, 2) gives Ceiling(230.1) / 100 = 2.31.
-        Return (Ceiling(dblIn * (10 ^ intDPs)) / (10 ^ intDPs))
+        ' Decimal keeps exact values exact: 1.1 * 100 is 110 there, not 110.00000000000001.
+        Return CDbl(Ceiling(CDec(dblIn) * CDec(10 ^ intDPs)) / CDec(10 ^ intDPs))
     End Function
 
     Public Shared Function ssPadNumber(ByVal intNumber As Integer, ByVal intPadTo As Integer) As String

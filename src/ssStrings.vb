@@ -361,7 +361,7 @@ Public Class ssStrings
             Dim Line2 As String = Trim(Microsoft.VisualBasic.Right(strIn, strIn.Length - strOut(0).Length))
             If Line2.Length > intLimit Then
                 ReDim Preserve strOut(2)
-                Line1 = Line2
+                Line1 = ""
                 While Line1.Length < intLimit - strWords.GetUpperBound(0)
                     If intSplitAt > 0 Then
                         Line1 += " "
@@ -371,7 +371,7 @@ Public Class ssStrings
                 End While
                 Line1 = Trim(Line1)
                 strOut(1) = Line1
-                Line2 = Trim(Microsoft.VisualBasic.Right(strIn, strIn.Length - -(strOut(0).Length) - strOut(1).Length))
+                Line2 = Trim(Microsoft.VisualBasic.Right(Line2, Line2.Length - strOut(1).Length))
                 strOut(2) = Line2
             Else
                 strOut(1) = Line2
@@ -531,7 +531,7 @@ Public Class ssStrings
                     End If
                 End If
             Next
-            strOut = Trim(Microsoft.VisualBasic.Mid(newStr, index + 1, i - index))
+            strOut = Replace(Trim(Microsoft.VisualBasic.Mid(newStr, index + 1, i - index)), s, strChars)
         Catch ex As Exception
 
         End Try
@@ -610,10 +610,10 @@ Public Class ssStrings
 NoSpacesToReplace:
 
         If Right(strOut, 2) = "Id" Then
-            Replace(strOut, "Id", "ID")
+            strOut = Replace(strOut, "Id", "ID")
         End If
         If Right(strOut, 2) = "id" Then
-            Replace(strOut, "id", "ID")
+            strOut = Replace(strOut, "id", "ID")
         End If
 
         strOut = Replace(strOut, "Xml", "XML")
@@ -756,7 +756,7 @@ NoCapitalise:
                         ' but the RegEx comparisons in this function won't recognise
                         ' 'del' as a match to 'Del()' so we must compare to uppercase
                         ' the original database text being imported to the app
-                        If strToTest.ToUpper Like strFromDatabase.ToUpper Then Return True
+                        If strToTest.ToUpper Like strCriteria(intGeneralCounter).ToUpper Then Return True
                         ' handle conflicts between import data like
                         ' FER(ND|NA)\{1,1.2,7,A,A.4,B} and input data like
                         ' FER(ND|NA)A
@@ -1316,7 +1316,7 @@ NoCapitalise:
         End If
 
         strClause &= strNONEREMOVED
-        If blnNoneFound Then
+        If blnNoneFound And Not blnNotIn Then
             strClause &= ")"
         End If
 
@@ -1511,7 +1511,7 @@ NoCapitalise:
         Dim strOut As String = ""
         strIn = LCase(strIn)
         For intLoop As Integer = 0 To strIn.Length - 1
-            strOut &= Asc(strIn.Substring(intLoop, 1)).ToString("x").ToUpper
+            strOut &= Asc(strIn.Substring(intLoop, 1)).ToString("x2").ToUpper
         Next
         Return strOut
     End Function
