@@ -9,8 +9,8 @@ Public Class ssOpSysServices
       (ByVal hWnd As IntPtr, _
       ByVal lpOperation As String, _
       ByVal lpFile As String, _
-      ByVal lpParameters As String, _
-      ByVal lpDirectory As String, _
+      <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpParameters As String, _
+      <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDirectory As String, _
       ByVal nShowCmd As Integer) As IntPtr
     ''' <summary>
     ''' Values are the Win32 nCmdShow codes; ShowMaximized and Maximize are both 3.
