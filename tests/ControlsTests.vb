@@ -1,0 +1,423 @@
+Public Class ControlsTests
+
+    Private Shared Function OnForm(Of T As Control)(ctl As T) As T
+        Dim frm As New Form()
+        frm.Controls.Add(ctl)
+        Return ctl
+    End Function
+
+    Private Shared Function CodeTable(ParamArray strPairs() As String) As DataTable
+        Dim dt As New DataTable()
+        dt.Columns.Add("CODE")
+        dt.Columns.Add("DESCRIPTION")
+        For i As Integer = 0 To strPairs.Length - 1 Step 2
+            dt.Rows.Add(strPairs(i), strPairs(i + 1))
+        Next
+        Return dt
+    End Function
+
+    ' Job 9
+    <Fact>
+    Public Sub FormsFitTheScreenAndFonts()
+        Dim szChild As Size = ssControls.GetSizeFromMainForm(New Size(1000, 700))
+        Assert.True(szChild = New Size(942, 608) OrElse szChild = New Size(948, 616), szChild.ToString())
+        Assert.Equal(500, ssControls.GetSizeFromMainForm(New Size(1000, 700), 500).Width)
+
+        Using frm As New Form(), pnl As New Panel(), txt As New TextBox(), tc As New TabControl(), btn As New Button()
+            Dim sngScale As Single = ssControls.GetWindowsMagnification(frm)
+            Assert.True(sngScale > 0)
+            Assert.Equal(sngScale, ssControls.CheckAndAdjustFormSize(frm, True, False, "Test"))
+            pnl.Controls.Add(txt)
+            frm.Controls.Add(pnl)
+            ssControls.ApplyFontToForm(frm, "V", 12)
+            Assert.Equal(12.0F, txt.Font.Size)
+            ssControls.ApplyFontToForm(frm, "", 20)
+            Assert.Equal(12.0F, txt.Font.Size)
+            tc.TabPages.Add(New TabPage() With {.Name = "tpOrders"})
+            Assert.True(ssControls.TabAlreadyAdded(tc, "tpOrders"))
+            Assert.False(ssControls.TabAlreadyAdded(tc, "tporders"))
+            ssControls.SetButtonToolTip(btn, "Saves", "Save", True)
+        End Using
+
+        Dim strKey As String = "FenbeNixTests\FontWarning"
+        ssRegistryServices.ssCreateKeyInHKCU(strKey)
+        Try
+            Assert.True(ssControls.TimeToGiveFontWarning(strKey))
+            ssControls.SetFontWarning(False, strKey)
+            Assert.False(ssControls.TimeToGiveFontWarning(strKey))
+            ssRegistryServices.ssWriteKeyInHKCU(strKey, "Font Warning", "False|01 January 2020")
+            Assert.True(ssControls.TimeToGiveFontWarning(strKey))
+            ssControls.SetFontWarning(True, strKey)
+            Assert.False(ssControls.TimeToGiveFontWarning(strKey))
+        Finally
+            ssRegistryServices.ssDeleteKeyInHKCU(strKey)
+        End Try
+    End Sub
+
+    ' Job 10
+    <Fact>
+    Public Sub PickListsAreFilled()
+        Dim frm As New Form()
+        Dim fill As Func(Of Action(Of ComboBox), ComboBox) =
+            Function(pop)
+                Dim cbo As New ComboBox()
+                frm.Controls.Add(cbo)
+                pop(cbo)
+                Assert.NotEqual(0, cbo.Items.Count)
+                Return cbo
+            End Function
+        Assert.Equal("C", fill(Sub(c) ssControls.PopulateLetterCombo(c, 1, 3)).Items(2))
+        Assert.Equal("7", fill(Sub(c) ssControls.PopulateNumberCombo(c, 5, 7)).Items(2))
+        Dim cboTimes = fill(Sub(c) ssControls.PopulateTimeOfDayCombo(c, 30, "08:00", True))
+        Assert.Equal({"<Select Time>", "24 Hours", "08:00", "08:30"}, cboTimes.Items.Cast(Of String).Take(4))
+        Assert.Equal(50, cboTimes.Items.Count)
+        Dim cboDays = fill(Sub(c) ssControls.PopulateDaysCombo(c, True))
+        Assert.Equal("1", cboDays.DataSource.Rows(1)("CODE"))
+        Assert.Equal("Sunday", cboDays.DataSource.Rows(1)("DESCRIPTION"))
+        Dim cboMonths = fill(Sub(c) ssControls.PopulateMonthsCombo(c, 2025, 2026))
+        Assert.Equal(24, cboMonths.Items.Count)
+        Assert.Equal("2026-12-01", cboMonths.SelectedValue)
+        Assert.Equal("January", fill(Sub(c) ssControls.PopulateMonthsCombo(c)).Text)
+        fill(Sub(c) ssControls.PopulateRetrievalPeriodsCombo(c))
+        fill(Sub(c) ssControls.PopulateDelimiterCombo(c))
+        fill(Sub(c) ssControls.PopulateRecordStatusCombo(c, "Inactive"))
+        Assert.Equal("dd/MM/yy", fill(Sub(c) ssControls.PopulateDateFormatCombo(c)).SelectedValue)
+        Assert.Equal(8, fill(Sub(c) ssControls.PopulateFreeIssueReasonCombo(c, True)).Items.Count)
+        fill(Sub(c) ssControls.PopulateSpacingCombo(c))
+        fill(Sub(c) ssControls.PopulatePaymentMethodsCombo(c))
+        Assert.Equal("A", fill(Sub(c) ssControls.PopulateFontFacesCombo(c)).SelectedValue)
+        fill(Sub(c) ssControls.PopulateFontStylesCombo(c))
+        fill(Sub(c) ssControls.PopulateFontColoursCombo(c))
+        fill(Sub(c) ssControls.PopulateDetailStatusCombo(c))
+
+        Dim dtYesNo As DataTable = ssControls.GetYesNoDatatable(True, True, True)
+        Assert.Equal({"U", "No", "Yes"}, dtYesNo.Rows.Cast(Of DataRow).Select(Function(r) r("CODE")))
+        Assert.Equal({"Y", "N"}, ssControls.GetYesNoDatatable().Rows.Cast(Of DataRow).Select(Function(r) r("CODE")))
+        Dim dtNumbers As DataTable = ssControls.GetNumbersDataTable(3, 5, {"three", "four", "five"})
+        Assert.Equal("5", dtNumbers.Rows(2)("CODE"))
+        Assert.Equal("five", dtNumbers.Rows(2)("DESCRIPTION"))
+        Assert.Equal(3, ssControls.GetGenderDatatable(True, "Mixed").Rows.Count)
+        Assert.Equal("Beta", ssControls.GetPricingRuleAppliesToDatatable({"Alpha", "Beta", "Gamma"}).Rows(2)("DESCRIPTION"))
+        For Each dt As DataTable In {ssControls.GetPrintStatusDatatable(), ssControls.GetCoSChangeOptionsDatatable(),
+                ssControls.GetNominalTypeDatatable(True), ssControls.GetModuleDatatable(True), ssControls.GetLedgerTypeDatatable(True),
+                ssControls.GetComparisonTypeDatatable(), ssControls.GetFrequencyDatatable(), ssControls.GetActiveInactiveDatatable("Closed", True, True),
+                ssControls.GetAccountStatusDatatable(), ssControls.GetVATDirectionDatatable(), ssControls.GetDuplicateColumnOptions(),
+                ssControls.GetFontFacesDatatable(), ssControls.GetFontStylesDatatable(), ssControls.GetFontColoursDatatable(),
+                ssControls.GetPreferenceDatatable(), ssControls.GetPreferenceDatatableAsIntegers(), ssControls.GetPreferenceDatatableWithIntegers(True),
+                ssControls.GetReplaceWhenConditionsDatatable(), ssControls.GetPreSufTypeDatatable(), ssControls.GetOrientationDataTable(),
+                ssControls.GetAgeingOptionsDataTable(), ssControls.GetAddressTypeDatatable(True), ssControls.GetMessageTypeDatatable(),
+                ssControls.GetMandatoryFieldDatatable(), ssControls.GetSurchargeSenseDatatable()}
+            Assert.NotEqual(0, dt.Rows.Count)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TimeOfDayComboSelectsTheSlotHoldingNow()
+        Dim strNow As String = Format(Date.Now, "HH") & ":00"
+        Dim cbo = OnForm(New ComboBox())
+        ssControls.PopulateTimeOfDayCombo(cbo, 60, "", False, True)
+        Assert.Equal(strNow, cbo.SelectedItem)
+        ssControls.PopulateTimeOfDayCombo(cbo, 60, "", True, True)
+        Assert.Equal(strNow, cbo.SelectedItem)
+    End Sub
+
+    ' Job 11
+    <Fact>
+    Public Sub TextBoxesAreChecked()
+        Dim txt = OnForm(New TextBox() With {.Text = "Ref: 123"})
+        Dim txtTo = OnForm(New TextBox() With {.Text = "31/12/2026"})
+        ssControls.SelectTextBoxContents(txt, ":")
+        Assert.Equal(": 123", txt.SelectedText)
+        ssControls.SelectTextBoxContents(txt)
+        Assert.Equal("Ref: 123", txt.SelectedText)
+        ssControls.PositionCursorAtEndOfTextBox(txt)
+        Assert.Equal(8, txt.SelectionStart)
+        ssControls.PositionCursorAtStartOfTextBox(txt)
+        Assert.Equal(0, txt.SelectionStart)
+
+        Using closer As New DialogCloser()
+            txt.Text = "01/02/2026"
+            Assert.True(ssControls.CheckValidDateInTextBox(txt, "From", "Test"))
+            Dim dtFrom, dtTo As Date
+            Assert.True(ssControls.CheckValidDateInTwoTextBoxes(txt, txtTo, "From", "To", dtFrom, dtTo, "Test"))
+            Assert.Equal(New Date(2026, 2, 1), dtFrom)
+            Assert.Equal(New Date(2026, 12, 31), dtTo)
+            Assert.True(ssControls.ValidateDates(txt, "Test", txtTo, True))
+            Assert.Equal("01/02/26", txt.Text)
+            txt.Text = "5"
+            Assert.True(ssControls.CheckValidNumberInTextBox(txt, "Qty", "Test", True, True))
+            Assert.True(ssControls.CheckValidNumberInTextBoxSilently(txt, True, True))
+            Assert.True(ssControls.CheckSpecificNumberInTextBox(txt, 5))
+            Assert.Equal(0, closer.Closed)
+
+            txt.Text = "not a date"
+            Assert.False(ssControls.CheckValidDateInTextBox(txt, "From", "Test"))
+            Assert.False(ssControls.ValidateDates(txt, "Test"))
+            txt.Text = "01/01/2027"
+            Assert.False(ssControls.CheckValidDateInTwoTextBoxes(txt, txtTo, "From", "To", Nothing, Nothing, "Test"))
+            Assert.False(ssControls.ValidateDates(txt, "Test", txtTo))
+            txtTo.Text = ""
+            Assert.False(ssControls.ValidateDates(txt, "Test", txtTo, True))
+            Application.DoEvents()
+            Assert.Equal(5, closer.Closed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NumberRulesTakePositiveThenNonNegativeThenNonZero()
+        Dim txt = OnForm(New TextBox())
+        Using closer As New DialogCloser()
+            For Each strCase In {"", "x"}
+                txt.Text = strCase
+                Assert.False(ssControls.CheckValidNumberInTextBoxSilently(txt, False, False))
+                Assert.False(ssControls.CheckSpecificNumberInTextBox(txt, 0))
+            Next
+            txt.Text = ""
+            Assert.True(ssControls.CheckValidNumberInTextBoxIfPresent(txt, "Qty", "Test", True, True))
+            txt.Text = "0"
+            Assert.False(ssControls.CheckValidNumberInTextBoxSilently(txt, False, True))
+            Assert.True(ssControls.CheckValidNumberInTextBoxSilently(txt, True, False, True))
+            Assert.False(ssControls.CheckValidNumberInTextBoxSilently(txt, True, False))
+            Assert.False(ssControls.CheckValidNumberInTextBox(txt, "Qty", "Test", True, False))
+            Assert.False(ssControls.CheckValidNumberInTextBoxIfPresent(txt, "Qty", "Test", True))
+            txt.Text = "-2"
+            Assert.False(ssControls.CheckValidNumberInTextBoxSilently(txt, False, False, True))
+            Assert.True(ssControls.CheckValidNumberInTextBoxSilently(txt, True, False))
+            Assert.False(ssControls.CheckValidNumberInTextBox(txt, "Qty", "Test", False, False, True))
+            Assert.True(ssControls.CheckSpecificNumberInTextBox(New TextBox() With {.Text = "-2.0"}, -2))
+            Application.DoEvents()
+            Assert.Equal(3, closer.Closed)
+        End Using
+        txt.Tag = "<Enter name>"
+        txt.Text = "<Enter name>"
+        Assert.True(ssControls.ssTextBoxWithTagIsEmpty(txt))
+        txt.Text = ""
+        Assert.True(ssControls.ssTextBoxWithTagIsEmpty(txt))
+        txt.Text = "Ann"
+        Assert.False(ssControls.ssTextBoxWithTagIsEmpty(txt))
+    End Sub
+
+    ' Job 12
+    <Fact>
+    Public Sub ComboBoxSelectionFollowsText()
+        Dim cbo = OnForm(New ComboBox() With {.DropDownStyle = ComboBoxStyle.DropDown})
+        cbo.Items.AddRange({"A:Apple", "B:Bread:Brown", "C:Cheese"})
+        ssControls.SetComboText(cbo, "C:Cheese")
+        Assert.Equal(2, cbo.SelectedIndex)
+        ssControls.SetComboText(cbo, "B", True)
+        Assert.Equal(1, cbo.SelectedIndex)
+        ssControls.SetComboText(cbo, "Apple", False, True)
+        Assert.Equal(0, cbo.SelectedIndex)
+        ssControls.SetComboText(cbo, "B:Bread", False, False, True)
+        Assert.Equal(1, cbo.SelectedIndex)
+        ssControls.SetComboText(cbo, "C:Ch", False, False, False, True)
+        Assert.Equal(2, cbo.SelectedIndex)
+        ssControls.SetComboText(cbo, "Nothing like it")
+        Assert.Equal(2, cbo.SelectedIndex)
+        ssControls.SetComboTextSimple(cbo, "A:Apple")
+        Assert.Equal(0, cbo.SelectedIndex)
+        ssControls.SelectComboBoxContents(cbo)
+        Assert.Equal(7, cbo.SelectionLength)
+        ssControls.ResetComboBox(cbo)
+        Assert.Equal(0, cbo.SelectedIndex)
+        Dim cboEmpty = OnForm(New ComboBox())
+        ssControls.ResetComboBox(cboEmpty)
+        Assert.Equal(-1, cboEmpty.SelectedIndex)
+
+        Dim cboBound = OnForm(New ComboBox() With {.ValueMember = "CODE", .DisplayMember = "DESCRIPTION"})
+        cboBound.DataSource = CodeTable("10", "Ten", "-5", "Discount", "20", "Twenty")
+        ssControls.PartialMatchCombo(cboBound, 1, "twe", True, True)
+        Assert.Equal(2, cboBound.SelectedIndex)
+        ssControls.PartialMatchCombo(cboBound, 1, "zzz", True, False)
+        Assert.Equal(0, cboBound.SelectedIndex)
+        Assert.True(ssControls.SetComboValueFromColumn(cboBound, 0, "20"))
+        Assert.Equal(2, cboBound.SelectedIndex)
+        Assert.True(ssControls.SetComboValueFromColumn(cboBound, 0, "-5.0", True))
+        Assert.Equal(1, cboBound.SelectedIndex)
+        Assert.False(ssControls.SetComboValueFromColumn(cboBound, 0, "-5.0"))
+        Assert.False(ssControls.SetComboValueFromColumn(cboBound, 0, Nothing))
+        ssControls.SetComboValueFromColumnUsingDatasource(cboBound, 0, "10")
+        Assert.Equal("Ten", cboBound.Text)
+        Dim dtIds As New DataTable()
+        dtIds.Columns.Add("ID", GetType(Integer))
+        dtIds.Columns.Add("NAME")
+        dtIds.Rows.Add(7, "Seven")
+        dtIds.Rows.Add(20, "Twenty")
+        Dim cboIds = OnForm(New ComboBox() With {.ValueMember = "ID", .DisplayMember = "NAME"})
+        cboIds.DataSource = dtIds
+        ssControls.SetComboValueFromColumnUsingDatasource(cboIds, 0, 20)
+        Assert.Equal("Twenty", cboIds.Text)
+    End Sub
+
+    <Fact>
+    Public Sub GridComboCellTakesTheMatchingItem()
+        Dim cell As New DataGridViewComboBoxCell()
+        cell.Items.AddRange("A:Apple", "B:Bread")
+        ssControls.SetDGVComboText(cell, "B:Bread")
+        Assert.Equal("B:Bread", cell.Value)
+        cell.Value = "C:Cheese"
+        ssControls.SetDGVComboText(cell, "A:Apple")
+        Assert.Equal("A:Apple", cell.Value)
+        ssControls.SetDGVComboText(cell, "B", True)
+        Assert.Equal("B:Bread", cell.Value)
+    End Sub
+
+    Private Shared Function FruitList(Optional eMode As SelectionMode = SelectionMode.MultiSimple) As ListBox
+        Dim lst = OnForm(New ListBox() With {.SelectionMode = eMode})
+        lst.Items.AddRange({"A:Apple", "B:Bread", "C:Cheese", "<NONE>"})
+        Return lst
+    End Function
+
+    Private Shared Function BoundList(Optional eMode As SelectionMode = SelectionMode.MultiSimple) As ListBox
+        Dim lst = OnForm(New ListBox() With {.SelectionMode = eMode})
+        lst.DataSource = CodeTable("1", "One", "2", "Two", "3", "Three")
+        lst.ValueMember = "CODE"
+        lst.DisplayMember = "DESCRIPTION"
+        lst.ClearSelected()
+        Return lst
+    End Function
+
+    ' Job 13
+    <Fact>
+    Public Sub ListBoxItemsAreFoundSelectedAndMoved()
+        Dim lst = FruitList(SelectionMode.One)
+        ssControls.SelectListBoxItem(lst, "c:cheese", False, False, False, True)
+        Assert.Equal(2, lst.SelectedIndex)
+        ssControls.SelectListBoxItem(lst, "Bread", False, True)
+        Assert.Equal(1, lst.SelectedIndex)
+        ssControls.SelectListBoxItem(lst, "A", True)
+        Assert.Equal(0, lst.SelectedIndex)
+        ssControls.MoveListBoxItem(lst, 1)
+        Assert.Equal({"B:Bread", "A:Apple"}, lst.Items.Cast(Of String).Take(2))
+        Assert.Equal(1, lst.SelectedIndex)
+        ssControls.MoveListBoxItem(lst, -1)
+        ssControls.MoveListBoxItem(lst, -1)
+        Assert.Equal("A:Apple", lst.Items(0))
+
+        Dim lstMulti = FruitList()
+        lstMulti.Items.Add("B:Bread")
+        ssControls.SelectParticularItemInListBox(lstMulti, "B:Bread")
+        Assert.Equal(2, ssControls.GetListBoxCount(lstMulti))
+        Assert.Equal(4, ssControls.FindItemIndexInListBox(lstMulti, "B:Bread"))
+        Assert.Equal(-1, ssControls.FindItemIndexInListBox(lstMulti, "Z"))
+        Assert.True(ssControls.FindItemInListBox(lstMulti, "C:Cheese"))
+        Assert.False(ssControls.FindItemInListBox(lstMulti, "C"))
+        Assert.True(ssControls.ValueIsInListbox(lstMulti, "A:Apple", False))
+        Assert.Equal(1, ssControls.FindItemSelectedStateInListBox(lstMulti, "B:Bread"))
+        Assert.Equal(0, ssControls.FindItemSelectedStateInListBox(lstMulti, "A:Apple"))
+        Assert.Equal({"B:Bread", "B:Bread"}, ssControls.GetListBoxArray(lstMulti))
+        ssControls.SelectAllOrNoneInListBox(lstMulti, True)
+        Assert.Equal(5, ssControls.GetListBoxCount(lstMulti))
+        ssControls.SelectAllOrNoneInListBox(lstMulti, False)
+        Assert.Null(ssControls.GetListBoxArray(lstMulti))
+
+        Dim lstBound = BoundList()
+        ssControls.SelectParticularValueInListBox(lstBound, "3", "CODE")
+        Assert.True(ssControls.ValueIsInListbox(lstBound, "2", True))
+        Assert.Equal("3", ssControls.GetListBoxSelectedValueAsString(lstBound, "CODE"))
+        Assert.Equal(3, ssControls.GetListBoxSelectedValueAsInteger(lstBound, "CODE"))
+        Assert.Equal(2, ssControls.GetListBoxItemValueAsInteger(lstBound, "CODE", 1))
+        Dim lstItems = OnForm(New ListBox())
+        lstItems.Items.Add(New ssListBoxItem() With {.ssName = "Shown", .ssTag = "T1"})
+        Assert.True(ssControls.FindItemInListBox(lstItems, "Shown"))
+    End Sub
+
+    ' Job 14
+    <Fact>
+    Public Sub ListBoxSelectionsBecomeStringsAndBack()
+        Dim lst = FruitList()
+        lst.SetSelected(0, True)
+        lst.SetSelected(2, True)
+        Assert.Equal("A:Apple,C:Cheese", ssControls.GetListBoxString(lst, False, False))
+        Assert.Equal("('A','C')", ssControls.GetListBoxString(lst, False, True, True))
+        Assert.Equal("'Apple','Cheese'", ssControls.GetListBoxString(lst, False, True, False, True, False, True))
+        Assert.Equal("A:Apple,B:Bread,C:Cheese,<NONE>", ssControls.GetListBoxString(lst, False, False, False, False, False, False, True))
+        Assert.Equal("A|C", ssControls.GenerateDelimitedStringFromListboxSelections(lst, "|", True, True))
+        Assert.Equal("A:Apple;C:Cheese", ssControls.GenerateDelimitedStringFromListboxSelections(lst, ";"))
+        Assert.Equal(" AND I.ABC_CLASS IN ('A','C')", ssControls.GetListBoxStringForABC(lst))
+        lst.SetSelected(3, True)
+        Assert.Equal(" AND (I.ABC_CLASS IS NULL OR I.ABC_CLASS IN ('A','C'))", ssControls.GetListBoxStringForABC(lst))
+        ssControls.SelectAllOrNoneInListBox(lst, False)
+        lst.SetSelected(3, True)
+        Assert.Equal(" AND I.ABC_CLASS IS NULL", ssControls.GetListBoxStringForABC(lst))
+        ssControls.SelectAllOrNoneInListBox(lst, False)
+        Assert.Equal("", ssControls.GetListBoxStringForABC(lst))
+        ssControls.SelectItemsInListboxFromDelimitedString(lst, "B|<NONE>", "|", True, True)
+        Assert.Equal({"B:Bread", "<NONE>"}, ssControls.GetListBoxArray(lst))
+        ssControls.SelectAllOrNoneInListBox(lst, False)
+        ssControls.SelectItemsInListboxFromDelimitedString(lst, "C:Cheese", "|")
+        Assert.Equal({"C:Cheese"}, ssControls.GetListBoxArray(lst))
+
+        Dim lstBound = BoundList()
+        lstBound.SetSelected(0, True)
+        lstBound.SetSelected(2, True)
+        Assert.Equal("('1','3')", ssControls.GetListBoxString(lstBound, True, True))
+        Assert.Equal("1,3", ssControls.GetListBoxString(lstBound, True, True, False, False, True, True))
+        Assert.Equal({"One", "Three"}, ssControls.GetListBoxArray(lstBound))
+        Assert.Equal({"1", "3"}, ssControls.GenerateStringArrayFromListBoxSelectedValues(lstBound, ","))
+        Assert.Equal({"1", "3"}, ssControls.GenerateStringArrayFromListBoxSelectedValues(lstBound, ",", True))
+        Assert.Equal("('1', '3')", ssControls.GenerateSelectStringFromListBoxSelectedValues(lstBound))
+        Assert.Equal("('A','X12')", ssControls.QueryStringFromList("A,12", ",", "X"))
+    End Sub
+
+    <Fact>
+    Public Sub ListBoxStringOfNoSelectionIsEmpty()
+        Dim lstBound = BoundList()
+        Assert.Equal("", ssControls.GetListBoxString(lstBound, True, True))
+        Assert.Equal("", ssControls.GetListBoxString(FruitList(), False, True))
+    End Sub
+
+    ' Job 15
+    <Fact>
+    Public Sub ListSelectionsAreKeptInSettingsAndRegistry()
+        Dim strKey As String = "FenbeNixTests\Lists"
+        ssRegistryServices.ssCreateKeyInHKCU(strKey)
+        Try
+            Dim lst = FruitList()
+            lst.SetSelected(0, True)
+            lst.SetSelected(3, True)
+            ssControls.GetOrSaveListSelections(lst, False, "FenbeNixTests", "Lists", "Fruit", "")
+            ssControls.GetOrSaveListSelections(lst, True, strKey, "Fruit")
+            Assert.Equal("1|0|0|1", ssRegistryServices.ssGetSetting("FenbeNixTests", "Lists", "Fruit"))
+            Assert.Equal("1|0|0|1", ssRegistryServices.ssReadKeyInHKCU(strKey, "Fruit"))
+            Dim lstFromSettings = FruitList()
+            ssControls.GetOrSaveListSelections(lstFromSettings, True, "FenbeNixTests", "Lists", "Fruit", "")
+            Assert.Equal({"A:Apple", "<NONE>"}, ssControls.GetListBoxArray(lstFromSettings))
+            Dim lstFromRegistry = FruitList()
+            ssControls.GetOrSaveListSelections(lstFromRegistry, False, strKey, "Fruit")
+            Assert.Equal({"A:Apple", "<NONE>"}, ssControls.GetListBoxArray(lstFromRegistry))
+            Dim lstDefault = FruitList()
+            ssControls.GetOrSaveListSelections(lstDefault, False, strKey, "Missing", "0|1|0|0")
+            Assert.Equal({"B:Bread"}, ssControls.GetListBoxArray(lstDefault))
+        Finally
+            ssRegistryServices.ssDeleteKeyInHKCU(strKey)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\FenbeNixTests", False)
+        End Try
+        Dim lstBound = BoundList()
+        lstBound.SetSelected(1, True)
+        Assert.Equal("Two" & vbCrLf, ssControls.CopyListBoxToClipboard(lstBound, True))
+        Assert.Equal("One" & vbCrLf & "Two" & vbCrLf & "Three" & vbCrLf, ssControls.CopyListBoxToClipboard(lstBound, False))
+    End Sub
+
+    ' Job 16
+    <Fact>
+    Public Sub CheckedListBoxesAreTicked()
+        Dim clb = OnForm(New CheckedListBox())
+        clb.DataSource = CodeTable("a", "Apple", "b", "Bread", "c", "Cheese")
+        clb.ValueMember = "CODE"
+        clb.DisplayMember = "DESCRIPTION"
+        Assert.Null(ssControls.GetCheckedListBoxArray(clb, False))
+        ssControls.CheckSpecificEntryInCheckedListbox(clb, "c")
+        ssControls.CheckSpecificEntryInCheckedListbox(clb, "a")
+        Assert.Equal(2, ssControls.GetCheckedListBoxCount(clb))
+        Assert.Equal({"APPLE", "CHEESE"}, ssControls.GetCheckedListBoxArray(clb, True))
+        Dim dt As DataTable = ssControls.GetCheckedListBoxSelectedPairsIntoDatatable(clb)
+        Assert.Equal({"a", "c"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("CODE")))
+        Assert.Equal("Cheese", dt.Rows(1)("DESCRIPTION"))
+        ssControls.SelectAllOrNoneInCheckedListBox(clb, True)
+        Assert.Equal(3, ssControls.GetCheckedListBoxCount(clb))
+        ssControls.SelectAllOrNoneInCheckedListBox(clb, False)
+        Assert.Equal(0, ssControls.GetCheckedListBoxSelectedPairsIntoDatatable(clb).Rows.Count)
+    End Sub
+
+End Class
