@@ -420,4 +420,79 @@ Public Class ControlsTests
         Assert.Equal(0, ssControls.GetCheckedListBoxSelectedPairsIntoDatatable(clb).Rows.Count)
     End Sub
 
+    Private Shared Function FruitListView() As ListView
+        Dim lv = OnForm(New ListView() With {.View = View.Details, .MultiSelect = True})
+        lv.Columns.Add("Name")
+        lv.Columns.Add("Qty/Box")
+        For Each strRow In {"Pear|3", "apple|10", "Fig|2", "Apple|5"}
+            lv.Items.Add(New ListViewItem(strRow.Split("|"c)))
+        Next
+        lv.Handle.ToInt64()
+        Return lv
+    End Function
+
+    Private Shared Function ListViewColumn(lv As ListView, intCol As Integer) As String()
+        Return lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(intCol).Text).ToArray()
+    End Function
+
+    ' Job 17
+    <Fact>
+    Public Sub SortListViewOrdersByTheClickedColumn()
+        Dim lv = FruitListView()
+        Dim chLast As ColumnHeader = Nothing
+        ssControls.SortListView(lv, 1, lv.Columns(1), chLast)
+        Assert.Equal({"10", "2", "3", "5"}, ListViewColumn(lv, 1))
+        Assert.Equal("> Qty/Box", lv.Columns(1).Text)
+        ssControls.SortListView(lv, 1, lv.Columns(1), chLast)
+        Assert.Equal({"5", "3", "2", "10"}, ListViewColumn(lv, 1))
+        Assert.Equal("< Qty/Box", lv.Columns(1).Text)
+        ssControls.SortListView(lv, 0, lv.Columns(0), chLast)
+        Assert.Equal("Qty/Box", lv.Columns(1).Text)
+        Assert.Equal("> Name", lv.Columns(0).Text)
+        Assert.Equal("Pear", lv.Items(3).Text)
+        ssControls.SortListView(lv, 1, lv.Columns(1), chLast, True)
+        Assert.Equal("Name", lv.Columns(0).Text)
+        Assert.Equal("> Qty/Box", lv.Columns(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingTheSortIndicatorForgetsTheColumn()
+        Dim lv = FruitListView()
+        Dim chLast As ColumnHeader = Nothing
+        ssControls.SortListView(lv, 0, lv.Columns(0), chLast)
+        ssControls.RemoveListViewSortIndicator(lv, chLast)
+        Assert.Equal("Name", lv.Columns(0).Text)
+        Assert.Null(lv.ListViewItemSorter)
+        ssControls.SortListView(lv, 0, lv.Columns(0), chLast)
+        Assert.Equal("> Name", lv.Columns(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ListViewsAreSearchedMovedAndExported()
+        Dim lv = FruitListView()
+        lv.Items.Add(New ListViewItem({"Kiwi:Green", "n/a"}))
+        ssControls.SelectListViewItem(lv, "Kiwi", True)
+        Assert.True(lv.Items(4).Selected)
+        ssControls.SelectListViewSubItem(lv, 1, "2")
+        Assert.Equal(2, ssControls.GetSelectedInListView(lv))
+        Assert.Equal("('Fig','Kiwi:Green')", ssControls.GetListViewString(lv, True))
+        ssControls.DeselectAllListViewItems(lv)
+        Assert.Equal("", ssControls.GetListViewString(lv, True))
+        ssControls.SelectAllListViewItems(lv)
+        Assert.Equal(5, ssControls.GetSelectedInListView(lv))
+        ssControls.SelectAllOrNoneInListView(lv, False)
+        lv.Items(2).Selected = True
+        ssControls.MoveListViewItem(lv, True)
+        Assert.Equal({"Pear", "Fig", "apple"}, ListViewColumn(lv, 0).Take(3))
+        Assert.Equal("2", lv.Items(1).SubItems(1).Text)
+        Assert.Equal(20.0, ssControls.GetColumnValueFromListView(lv, 1))
+        Assert.Equal(0, ssControls.GetZeroBasedSeqInListView(lv, 4, 0, "Apple"))
+        Assert.Equal(-1, ssControls.GetZeroBasedSeqInListView(lv, 2, 0, "Apple"))
+        Assert.True(ssControls.ValueIsInListView(lv, "KIWI:GREEN"))
+        Dim dt As DataTable = ssControls.DataTableFromListView(lv)
+        Assert.Equal("Qty_Box", dt.Columns(1).ColumnName)
+        Assert.Equal(5, ssControls.DataSetFromListView(lv).Tables(0).Rows.Count)
+        Assert.Null(ssControls.DataTableFromListView(New ListView()))
+    End Sub
+
 End Class
