@@ -3193,6 +3193,8 @@ NextI:
             End If
             Dim rwgrd As New ArrayList
             For c = 0 To grdGrid.ColumnCount - 1
+                ' Only the columns that became table columns above give values.
+                If Not (TypeOf (grdGrid.Columns(c)) Is DataGridViewTextBoxColumn OrElse TypeOf (grdGrid.Columns(c)) Is DataGridViewComboBoxColumn OrElse TypeOf (grdGrid.Columns(c)) Is DataGridViewCheckBoxColumn) Then Continue For
                 Try
                     rwgrd.Add(grdGrid.Rows.Item(r).Cells(c).Value)
                 Catch ex As Exception

@@ -495,4 +495,143 @@ Public Class ControlsTests
         Assert.Null(ssControls.DataTableFromListView(New ListView()))
     End Sub
 
+    Private Shared Function FruitGrid() As DataGridView
+        Dim dgv = OnForm(New DataGridView() With {.AllowUserToAddRows = False, .Width = 600})
+        ssControls.AddGridColumn(dgv, 0, "Textbox", "colName", "Name/Kind")
+        ssControls.AddGridColumn(dgv, 1, "Textbox", "colQty", "Qty")
+        ssControls.AddGridColumn(dgv, 2, "Checkbox", "colSel", "Sel")
+        ssControls.AddGridColumn(dgv, 3, "Textbox", "colID", "ID")
+        ssControls.AddGridColumn(dgv, 4, "Button", "colGo", "Go", Nothing, "", "Go")
+        dgv.Rows.Add("pear", 3, 0, 11)
+        dgv.Rows.Add("Apple", 10, 1, 12)
+        dgv.Rows.Add("FIG", 2, 0, 13)
+        dgv.Rows.Add("apple", 5, 1, 14)
+        dgv.Handle.ToInt64()
+        Return dgv
+    End Function
+
+    Private Shared Function GridColumn(dgv As DataGridView, intCol As Integer) As Object()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(intCol).Value).ToArray()
+    End Function
+
+    ' Job 18
+    <Fact>
+    Public Sub GridRowsAreFoundAndMoved()
+        Dim dgv = FruitGrid()
+        Assert.True(ssControls.GoToCellValueContaining(dgv, "IG", 0))
+        Assert.Equal(2, dgv.CurrentCell.RowIndex)
+        Assert.False(ssControls.GoToCellValueContaining(dgv, "kiwi", 0))
+        Assert.True(ssControls.GoToCellValueExact(dgv, "Apple", 0))
+        Assert.Equal(1, dgv.CurrentCell.RowIndex)
+        ssControls.MoveGridRow(dgv, 1, True)
+        Assert.Equal({"Apple", "pear", "FIG", "apple"}, GridColumn(dgv, 0))
+        Assert.Equal("10", dgv.Rows(0).Cells(1).Value)
+        ssControls.PasteGridRowFromStringArray(dgv, 3, ssControls.CopyGridRowtoStringArray(dgv, 2))
+        Assert.Equal({"FIG", "2", "0", "13"}, GridColumn(dgv, 0).Skip(3).Concat({dgv.Rows(3).Cells(1).Value, dgv.Rows(3).Cells(2).Value, dgv.Rows(3).Cells(3).Value}))
+        Assert.Equal(2, ssControls.TestTextInGrid(dgv, 0, "FIG"))
+        Assert.Equal(1, ssControls.TestTextInGrid(dgv, 0, "Ap", True))
+        Assert.Equal(3, ssControls.FindRowForTextInGrid(dgv, 0, "FIG"))
+        Assert.Equal(-1, ssControls.FindRowForTextInGrid(dgv, 0, "kiwi"))
+        Assert.Equal(1, ssControls.GetZeroBasedSeqInGrid(dgv, 3, 0, "FIG"))
+        dgv.Rows(0).Cells(1).Value = DBNull.Value
+        Assert.True(ssControls.IsEmptyCell(dgv.Rows(0).Cells(1)))
+        Assert.True(ssControls.IsEmptyCell(New DataGridViewTextBoxCell() With {.Value = ""}))
+        Assert.False(ssControls.IsEmptyCell(dgv.Rows(0).Cells(0)))
+        Assert.False(ssControls.IsEmptyCell(New DataGridViewTextBoxCell() With {.Value = 0}))
+    End Sub
+
+    <Fact>
+    Public Sub MoveGridRowTestMovesTheCurrentRow()
+        Dim dgv = FruitGrid()
+        dgv.CurrentCell = dgv.Rows(2).Cells(0)
+        ssControls.MoveGridRowTest(dgv, True)
+        Assert.Equal({"pear", "FIG", "Apple", "apple"}, GridColumn(dgv, 0))
+        dgv.CurrentCell = dgv.Rows(0).Cells(0)
+        ssControls.MoveGridRowTest(dgv, False)
+        Assert.Equal({"FIG", "pear", "Apple", "apple"}, GridColumn(dgv, 0))
+    End Sub
+
+    ' Job 19
+    <Fact>
+    Public Sub GridTicksAndValuesAreCounted()
+        Dim dgv = FruitGrid()
+        Assert.Equal(2, ssControls.GetSelectedInGrid(dgv, 2))
+        Assert.Equal(1, ssControls.GetSelectedInGrid(dgv, 2, 3, "14"))
+        Assert.Equal(1, ssControls.GetCountOfStringValuesFromGrid(dgv, 0, "apple"))
+        Assert.Equal(0, ssControls.GetCountOfStringValuesFromGrid(dgv, 0, "apple", 1, "10"))
+        Assert.Equal(2, ssControls.GetCountOfUCStringValuesFromGrid(dgv, 0, "APPLE"))
+        Assert.Equal(1, ssControls.GetCountOfIntegerValuesFromGrid(dgv, 1, 10))
+        Assert.Equal(1, ssControls.GetCountOfSequencesFromGrid(dgv, 3, 13))
+        Assert.Equal(14, ssControls.GetSelectedIDFromGridRow(dgv, 2, 3))
+        Assert.Equal(14.0, ssControls.GetSelectedNumericFromGridRow(dgv, 2, 3))
+        Assert.Equal("apple", ssControls.GetSelectedStringFromGridRow(dgv, 2, 0))
+        Assert.Equal(20.0, ssControls.GetValueFromGridColumn(dgv, 1))
+        Assert.Equal(15.0, ssControls.GetValueFromGridColumn(dgv, 1, 2, "1"))
+        Assert.Equal(5.0, ssControls.GetValueFromGridColumn(dgv, 1, 2, "1", 3, "14"))
+        Assert.Equal(14, ssControls.GetMaxIntegerValueFromColumn(dgv, 3))
+        Assert.Equal(12, ssControls.GetMaxIntegerValueFromColumn(dgv, 3, 0, "Apple"))
+        Assert.Equal(23.0, ssControls.GetBalanceToFromColumns(dgv, 1, 1, 3))
+        ssControls.SetSelectedInGrid(dgv, 0, "FIG")
+        Assert.Equal(2, dgv.CurrentCell.RowIndex)
+        ssControls.SelectRowInGrid(dgv, 3, 12)
+        Assert.Equal(1, dgv.CurrentCell.RowIndex)
+        ssControls.SetSelectedInGrid(dgv, 2, 1)
+        Assert.Equal(4, ssControls.GetSelectedInGrid(dgv, 2))
+        ssControls.SetOthersUnSelectedInGrid(dgv, 2, 3, 0)
+        Assert.Equal(14, ssControls.GetSelectedIDFromGridRow(dgv, 2, 3))
+        Assert.Equal(1, ssControls.GetSelectedInGrid(dgv, 2))
+        ssControls.SetSelectedInGrid(dgv, 2, True)
+        Assert.Equal(4, ssControls.GetSelectedInGridByBoolean(dgv, 2))
+        ssControls.SetOthersUnSelectedInGrid(dgv, 2, 0, False)
+        Assert.Equal(1, ssControls.GetSelectedInGridByBoolean(dgv, 2))
+        ssControls.ClearCellsInColumn(dgv, 1)
+        Assert.Equal(0.0, ssControls.GetValueFromGridColumn(dgv, 1))
+        ssControls.SetSelectedInGrid(dgv, 2, 0)
+        Assert.Equal(-1, ssControls.GetSelectedIDFromGridRow(dgv, 2, 3))
+
+        Dim cell As New DataGridViewTextBoxCell()
+        Assert.Equal("", ssControls.GetValueFromCellAsString(cell))
+        Assert.Equal(-1, ssControls.GetValueFromCellAsInteger(cell))
+        Assert.Equal(-99999.0, ssControls.GetValueFromCellAsDouble(cell, True))
+        Assert.Equal(Date.MinValue, ssControls.GetValueFromCellAsDateTime(cell))
+        Assert.False(ssControls.GetValueFromCellAsBoolean(cell))
+        cell.Value = "$12.50"
+        Assert.Equal(12.5, ssControls.GetValueFromCellAsDouble(cell))
+        Assert.Equal(-1L, ssControls.GetValueFromCellAsLong(cell))
+        cell.Value = 2.5
+        Assert.Equal(2, ssControls.GetValueFromCellAsInteger(cell))
+        Assert.True(ssControls.GetValueFromCellAsBoolean(cell))
+        cell.Value = "31/12/2026"
+        Assert.Equal(New Date(2026, 12, 31), ssControls.GetValueFromCellAsDateTime(cell))
+        Assert.Equal("31/12/2026", ssControls.GetValueFromCellAsString(cell))
+    End Sub
+
+    ' Job 20
+    <Fact>
+    Public Sub GridsAreLaidOutAndExported()
+        Dim dgv = FruitGrid()
+        Assert.IsType(Of DataGridViewCheckBoxColumn)(dgv.Columns("colSel"))
+        Assert.IsType(Of DataGridViewButtonColumn)(dgv.Columns("colGo"))
+        ssControls.AddGridColumn(dgv, 0, "Picture", "colPic", "Pic")
+        Assert.Equal(5, dgv.Columns.Count)
+        ssControls.SetGridStyle(dgv, 40, 30, 0, False, True)
+        Assert.Equal(40, dgv.RowHeadersWidth)
+        Assert.Equal(30, dgv.ColumnHeadersHeight)
+        ssControls.HideGridColumn(dgv, "colID")
+        Dim intVisible As Integer = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width)
+        ssControls.PadGridColumns(dgv, 0, True, 0)
+        Assert.Equal(600 + 40, dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width))
+        ssControls.SetGridStyle(dgv, 40, 30, 0, True, True, 10, 5)
+        Assert.False(dgv.Columns(0).Visible)
+        dgv.Rows(0).Cells(0).Selected = True
+        ssControls.DeselectAllCells(dgv)
+        Assert.Equal(0, dgv.SelectedCells.Count)
+        dgv.Rows(2).Visible = False
+        Dim dt As DataTable = ssControls.DataSetFromDataGridView(dgv, True).Tables(0)
+        Assert.Equal({"Name_Kind", "Qty", "Sel", "ID"}, dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Assert.Equal(3, dt.Rows.Count)
+        Assert.Equal("apple", dt.Rows(2)(0))
+        Assert.Null(ssControls.DataSetFromDataGridView(OnForm(New DataGridView() With {.AllowUserToAddRows = False})))
+    End Sub
+
 End Class
