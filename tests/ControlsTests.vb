@@ -113,7 +113,8 @@ Public Class ControlsTests
 
     <Fact>
     Public Sub TimeOfDayComboSelectsTheSlotHoldingNow()
-        Dim strNow As String = Format(Date.Now, "HH") & ":00"
+        ' A slot is taken once the next one has not yet begun, so on the hour the previous slot holds.
+        Dim strNow As String = Format(If(Date.Now.Minute = 0, Date.Now.AddMinutes(-1), Date.Now), "HH") & ":00"
         Dim cbo = OnForm(New ComboBox())
         ssControls.PopulateTimeOfDayCombo(cbo, 60, "", False, True)
         Assert.Equal(strNow, cbo.SelectedItem)

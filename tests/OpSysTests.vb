@@ -31,9 +31,13 @@ Public Class OpSysTests
 
     <Fact>
     Public Sub SubstMapsAndUnmapsADrive()
+        Dim strTable As String = Path.Combine(If(Environment.GetEnvironmentVariable("TMPDIR"), "/tmp"), "subst-drives")
         Assert.True(ssOpSysServices.ssMapDrive("S", "server\share"))
-        Threading.Thread.Sleep(500)
+        Threading.Thread.Sleep(1000)
+        Assert.Contains("S: => \\server\share", File.ReadAllText(strTable))
         Assert.True(ssOpSysServices.ssUnMapDrive("S"))
+        Threading.Thread.Sleep(1000)
+        Assert.DoesNotContain("S: =>", File.ReadAllText(strTable))
     End Sub
 
     <Fact>
