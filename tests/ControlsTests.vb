@@ -39,6 +39,7 @@ Public Class ControlsTests
             ssControls.SetButtonToolTip(btn, "Saves", "Save", True)
         End Using
 
+        EnsureSoftwareKeys()
         Dim strKey As String = "FenbeNixTests\FontWarning"
         ssRegistryServices.ssCreateKeyInHKCU(strKey)
         Try
@@ -371,6 +372,7 @@ Public Class ControlsTests
     ' Job 15
     <Fact>
     Public Sub ListSelectionsAreKeptInSettingsAndRegistry()
+        EnsureSoftwareKeys()
         Dim strKey As String = "FenbeNixTests\Lists"
         ssRegistryServices.ssCreateKeyInHKCU(strKey)
         Try

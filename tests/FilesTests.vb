@@ -171,6 +171,7 @@ Public Class FilesTests
     ' Job 37
     <Fact>
     Public Sub SettingsAndRegistryKeepValues()
+        EnsureSoftwareKeys()
         Try
             ssRegistryServices.ssSaveSetting("FenbeNixTests", "Main", "Colour", "Blue")
             Assert.Equal("Blue", ssRegistryServices.ssGetSetting("FenbeNixTests", "Main", "Colour", "Red"))

@@ -170,6 +170,7 @@ Public Class ScreensTests
     ' Job 7
     <Fact>
     Public Sub DummyFormRemembersItsBounds()
+        EnsureSoftwareKeys()
         Try
             Using frm As New frmDummy()
                 frm.Show()

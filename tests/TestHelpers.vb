@@ -28,3 +28,14 @@ Friend Class DialogCloser
         mtmr.Dispose()
     End Sub
 End Class
+
+Friend Module RegistryHelper
+    ''' <summary>
+    ''' Windows always has HKCU\Software and HKLM\Software, which the registry members open; a new
+    ''' Mono registry has neither until something creates them.
+    ''' </summary>
+    Friend Sub EnsureSoftwareKeys()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software").Dispose()
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software").Dispose()
+    End Sub
+End Module
