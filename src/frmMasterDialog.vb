@@ -296,7 +296,7 @@ Public Class frmMasterDialog
         End Get
         Set(value As Boolean)
             mblnActionButtonDoubleWidth = value
-            btnAction.Width = mintButtonwidth * 2
+            btnAction.Width = If(value, mintButtonwidth * 2, mintButtonwidth)
         End Set
     End Property
 
@@ -306,7 +306,7 @@ Public Class frmMasterDialog
         End Get
         Set(value As Boolean)
             mblnOKButtonDoubleWidth = value
-            btnOK.Width = mintButtonwidth * 2
+            btnOK.Width = If(value, mintButtonwidth * 2, mintButtonwidth)
         End Set
     End Property
 

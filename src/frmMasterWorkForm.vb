@@ -300,7 +300,7 @@ Public Class frmMasterWorkForm
         End Get
         Set(ByVal Value As Boolean)
             mblnActionButtonDoubleWidth = value
-            btnAction.Width = mintButtonwidth * 2
+            btnAction.Width = If(value, mintButtonwidth * 2, mintButtonwidth)
         End Set
         End Property
 
@@ -310,7 +310,7 @@ Public Class frmMasterWorkForm
         End Get
         Set(ByVal Value As Boolean)
             mblnOKButtonDoubleWidth = value
-            btnOK.Width = mintButtonwidth * 2
+            btnOK.Width = If(value, mintButtonwidth * 2, mintButtonwidth)
         End Set
         End Property
 
@@ -406,7 +406,6 @@ Public Class frmMasterWorkForm
                 Case sseMasterWorkFormSize.wfsFenbeNix
                     mintMinWidth = 972
                     mintMinHeight = 684
-                ' Both A4 sizes share one minimum.
                 Case sseMasterWorkFormSize.wfsFenbeNixWide
                     mintMinWidth = 1040
                     mintMinHeight = 684

@@ -1501,17 +1501,17 @@ Public Class ssControls
             Return (False)
         End If
         If blnRequirePositive Then
-            If Convert.ToDouble(txtCtrl.Text) <= 0 Then
+            If CDbl(txtCtrl.Text) <= 0 Then
                 Return (False)
             End If
         Else
             If blnRequireNonNegative Then
-                If Convert.ToDouble(txtCtrl.Text) < 0 Then
+                If CDbl(txtCtrl.Text) < 0 Then
                     Return (False)
                 End If
             Else
                 If blnRequireNonZero Then
-                    If Convert.ToDouble(txtCtrl.Text) = 0 Then
+                    If CDbl(txtCtrl.Text) = 0 Then
                         Return (False)
                     End If
                 End If
@@ -1537,21 +1537,21 @@ Public Class ssControls
             Return (False)
         End If
         If blnRequirePositive Then
-            If Convert.ToDouble(txtCtrl.Text) <= 0 Then
+            If CDbl(txtCtrl.Text) <= 0 Then
                 MessageBox.Show("You must enter a positive number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtCtrl.Focus()
                 Return (False)
             End If
         Else
             If blnRequireNonNegative Then
-                If Convert.ToDouble(txtCtrl.Text) < 0 Then
+                If CDbl(txtCtrl.Text) < 0 Then
                     MessageBox.Show("You must enter zero or a positive number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     txtCtrl.Focus()
                     Return (False)
                 End If
             Else
                 If blnRequireNonZero Then
-                    If Convert.ToDouble(txtCtrl.Text) = 0 Then
+                    If CDbl(txtCtrl.Text) = 0 Then
                         MessageBox.Show("You must enter a non-zero number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         txtCtrl.Focus()
                         Return (False)
@@ -1577,21 +1577,21 @@ Public Class ssControls
             Return (False)
         End If
         If blnRequirePositive Then
-            If Convert.ToDouble(txtCtrl.Text) <= 0 Then
+            If CDbl(txtCtrl.Text) <= 0 Then
                 MessageBox.Show("You must enter a positive number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtCtrl.Focus()
                 Return (False)
             End If
         Else
             If blnRequireNonNegative Then
-                If Convert.ToDouble(txtCtrl.Text) < 0 Then
+                If CDbl(txtCtrl.Text) < 0 Then
                     MessageBox.Show("You must enter zero or a positive number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     txtCtrl.Focus()
                     Return (False)
                 End If
             Else
                 If blnRequireNonZero Then
-                    If Convert.ToDouble(txtCtrl.Text) = 0 Then
+                    If CDbl(txtCtrl.Text) = 0 Then
                         MessageBox.Show("You must enter a non-zero number in the '" & strLabel & "' box!", strMessageBoxHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         txtCtrl.Focus()
                         Return (False)
@@ -1613,7 +1613,7 @@ Public Class ssControls
         If Not IsNumeric(txtCtrl.Text) Then
             Return (False)
         End If
-        If Not Convert.ToDouble(txtCtrl.Text) = dblNumberToCheck Then
+        If Not CDbl(txtCtrl.Text) = dblNumberToCheck Then
             Return (False)
         End If
         Dim blnContinue As Boolean = True
@@ -2490,7 +2490,7 @@ NextI:
         For i = 0 To strArray.GetUpperBound(0)
             If strPrefixNumbersWith <> "" Then
                 If IsNumeric(strArray(i)) Then
-                    strArray(i) = strPrefixNumbersWith & strArray(i)
+                    strArray(i) = strPrefixNumbersWith & Trim(strArray(i))
                 End If
             End If
             strReturn &= "'" & Trim(strArray(i)) & "'"
@@ -2902,11 +2902,11 @@ NextI:
             For i = 0 To .Items.Count - 1
                 If intColumn = 0 Then
                     If IsNumeric(.Items.Item(i).Text) Then
-                        dblReturn += Convert.ToDouble(.Items.Item(i).Text)
+                        dblReturn += CDbl(.Items.Item(i).Text)
                     End If
                 Else
                     If IsNumeric(.Items.Item(i).SubItems.Item(intColumn).Text) Then
-                        dblReturn += Convert.ToDouble(.Items.Item(i).SubItems.Item(intColumn).Text)
+                        dblReturn += CDbl(.Items.Item(i).SubItems.Item(intColumn).Text)
                     End If
                 End If
             Next i
@@ -3030,7 +3030,7 @@ NextI:
                 ' Like is a wildcard match, so *, ?, # and [ in strSearchFor act as patterns. The
                 ' second test uses the upper-cased term and so also finds values stored in upper
                 ' case.
-                If row.Cells(intColIndex).Value.ToString Like "*" & strSearchFor & "*" Or row.Cells(intColIndex).Value.ToString Like "*" & strSearchFor.ToUpper & "*" Then
+                If Convert.ToString(row.Cells(intColIndex).Value) Like "*" & strSearchFor & "*" Or Convert.ToString(row.Cells(intColIndex).Value) Like "*" & strSearchFor.ToUpper & "*" Then
                     row.Selected = True
                     .CurrentCell = row.Cells(intColIndex)
                     .FirstDisplayedScrollingRowIndex = row.Index
@@ -3055,7 +3055,7 @@ NextI:
                 .Refresh()
                 .Focus()
             Else
-                If i = .Rows.Count - 1 Then Exit Sub
+                If i = .Rows.Count - 1 OrElse i + 1 = .NewRowIndex Then Exit Sub
                 .Rows.Remove(rowMoved)
                 .Rows.Insert(i + 1, rowMoved)
                 .Refresh()
@@ -3613,7 +3613,7 @@ NextI:
         With dgvToCheck
             For i = 0 To .Rows.Count - 1
                 If Not (.Rows.Item(i).Cells(shtSelColIndex).Value = Nothing) Then
-                    If .Rows.Item(i).Cells(shtSelColIndex).Value > -1 Then
+                    If .Rows.Item(i).Cells(shtSelColIndex).Value > 0 Then
                         dblReturn = .Rows.Item(i).Cells(shtIDColIndex).Value
                     End If
                 End If
@@ -3822,7 +3822,7 @@ NextI:
         If bValue Is DBNull.Value Then Return (False)
         If bValue.ToString = "" Then Return (False)
         If Not IsNumeric(bValue) Then Return (False)
-        Return (Convert.ToBoolean(bValue))
+        Return (CBool(bValue))
     End Function
 
     ''' <summary>
@@ -3892,7 +3892,7 @@ NextI:
             For Each row As DataGridViewRow In .Rows()
                 ' This is an exact, case-sensitive comparison of the cell text, and the first
                 ' match wins.
-                If row.Cells(intColIndex).Value.ToString = strSearchFor Then
+                If Convert.ToString(row.Cells(intColIndex).Value) = strSearchFor Then
                     row.Selected = True
                     .CurrentCell = row.Cells(intColIndex)
                     .FirstDisplayedScrollingRowIndex = row.Index

@@ -140,7 +140,7 @@ Public Class ssFileServices
         End If
 
         'Show the dialog and get path
-        objFolderDialog.ShowDialog()
+        If objFolderDialog.ShowDialog() <> DialogResult.OK Then objFolderDialog.SelectedPath = ""
         strFolderPath = objFolderDialog.SelectedPath
         'Ensure that the foldername ends in a \ unless it is an empty string
         If strFolderPath <> "" Then

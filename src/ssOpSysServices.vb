@@ -54,10 +54,10 @@ Public Class ssOpSysServices
         If Not blnRunning Then
             If blnStartIfNot Then                               'start the process
                 Dim path As String = Environment.CurrentDirectory                   'save current directory
-                ' Changes the process-wide current directory so the program starts from its own
-                ' folder. Other threads see this directory until it is restored.
-                Environment.CurrentDirectory = ssFileServices.ssFilePath(strProcessFile)  'change to program directory
                 Try
+                    ' Changes the process-wide current directory so the program starts from its own
+                    ' folder. Other threads see this directory until it is restored.
+                    Environment.CurrentDirectory = ssFileServices.ssFilePath(strProcessFile)  'change to program directory
                     'Start a file and let Windows decide what program will open it
                     Process.Start(strProcessFile)
                 Catch ex As Exception
@@ -544,12 +544,12 @@ Public Class ssOpSysServices
     ''' <summary>
     ''' subst runs asynchronously, so True only means the command was launched, not that the drive
     ''' exists. Pass the letter without a colon and the path without leading backslashes. For
-    ''' example, "X" and "server\share" run "subst X: \\server\share".
+    ''' example, "X" and "server\share" run subst X: "\\server\share".
     ''' </summary>
     Public Shared Function ssMapDrive(ByVal strDriveLetter As String, ByVal strPath As String) As Boolean
         Dim blnReturn As Boolean = False
         Try
-            Shell("subst " & strDriveLetter & ": \\" & strPath, AppWinStyle.MinimizedFocus)
+            Shell("subst " & strDriveLetter & ": ""\\" & strPath & """", AppWinStyle.MinimizedFocus)
             blnReturn = True
         Catch ex As Exception
 

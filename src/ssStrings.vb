@@ -610,10 +610,10 @@ Public Class ssStrings
 NoSpacesToReplace:
 
         If Right(strOut, 2) = "Id" Then
-            strOut = Replace(strOut, "Id", "ID")
+            strOut = Left(strOut, Len(strOut) - 2) & "ID"
         End If
         If Right(strOut, 2) = "id" Then
-            strOut = Replace(strOut, "id", "ID")
+            strOut = Left(strOut, Len(strOut) - 2) & "ID"
         End If
 
         strOut = Replace(strOut, "Xml", "XML")

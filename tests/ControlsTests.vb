@@ -150,6 +150,11 @@ Public Class ControlsTests
             Assert.True(ssControls.CheckValidNumberInTextBox(txt, "Qty", "Test", True, True))
             Assert.True(ssControls.CheckValidNumberInTextBoxSilently(txt, True, True))
             Assert.True(ssControls.CheckSpecificNumberInTextBox(txt, 5))
+            txt.Text = "£12.50"
+            Assert.True(ssControls.CheckValidNumberInTextBox(txt, "Price", "Test", True, True))
+            Assert.True(ssControls.CheckValidNumberInTextBoxSilently(txt, True, True))
+            Assert.True(ssControls.CheckValidNumberInTextBoxIfPresent(txt, "Price", "Test", True, True))
+            Assert.True(ssControls.CheckSpecificNumberInTextBox(txt, 12.5))
             Assert.Equal(0, closer.Closed)
 
             txt.Text = "not a date"
@@ -160,8 +165,10 @@ Public Class ControlsTests
             Assert.False(ssControls.ValidateDates(txt, "Test", txtTo))
             txtTo.Text = ""
             Assert.False(ssControls.ValidateDates(txt, "Test", txtTo, True))
+            txt.Text = "(5)"
+            Assert.False(ssControls.CheckValidNumberInTextBox(txt, "Qty", "Test", True, True))
             Application.DoEvents()
-            Assert.Equal(5, closer.Closed)
+            Assert.Equal(6, closer.Closed)
         End Using
     End Sub
 
@@ -359,7 +366,7 @@ Public Class ControlsTests
         Assert.Equal({"1", "3"}, ssControls.GenerateStringArrayFromListBoxSelectedValues(lstBound, ","))
         Assert.Equal({"1", "3"}, ssControls.GenerateStringArrayFromListBoxSelectedValues(lstBound, ",", True))
         Assert.Equal("('1', '3')", ssControls.GenerateSelectStringFromListBoxSelectedValues(lstBound))
-        Assert.Equal("('A','X12')", ssControls.QueryStringFromList("A,12", ",", "X"))
+        Assert.Equal("('AB','P12','P7')", ssControls.QueryStringFromList("AB, 12, 7", ",", "P"))
     End Sub
 
     <Fact>
@@ -489,6 +496,8 @@ Public Class ControlsTests
         Assert.Equal({"Pear", "Fig", "apple"}, ListViewColumn(lv, 0).Take(3))
         Assert.Equal("2", lv.Items(1).SubItems(1).Text)
         Assert.Equal(20.0, ssControls.GetColumnValueFromListView(lv, 1))
+        lv.Items(0).SubItems(1).Text = "£12.50"
+        Assert.Equal(29.5, ssControls.GetColumnValueFromListView(lv, 1))
         Assert.Equal(0, ssControls.GetZeroBasedSeqInListView(lv, 4, 0, "Apple"))
         Assert.Equal(-1, ssControls.GetZeroBasedSeqInListView(lv, 2, 0, "Apple"))
         Assert.True(ssControls.ValueIsInListView(lv, "KIWI:GREEN"))
@@ -517,6 +526,17 @@ Public Class ControlsTests
         Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(intCol).Value).ToArray()
     End Function
 
+    Private Shared Function PartsGrid() As DataGridView
+        Dim dgv = OnForm(New DataGridView())
+        dgv.Columns.Add("colCode", "Code")
+        dgv.Columns.Add("colDescription", "Description")
+        dgv.Rows.Add("P1", Nothing)
+        dgv.Rows.Add("P2", "Socket")
+        dgv.Rows.Add("P3", "Plug")
+        dgv.Handle.ToInt64()
+        Return dgv
+    End Function
+
     ' Job 18
     <Fact>
     Public Sub GridRowsAreFoundAndMoved()
@@ -526,6 +546,8 @@ Public Class ControlsTests
         Assert.False(ssControls.GoToCellValueContaining(dgv, "kiwi", 0))
         Assert.True(ssControls.GoToCellValueExact(dgv, "Apple", 0))
         Assert.Equal(1, dgv.CurrentCell.RowIndex)
+        Assert.True(ssControls.GoToCellValueContaining(PartsGrid(), "Socket", 1))
+        Assert.False(ssControls.GoToCellValueExact(PartsGrid(), "P9", 0))
         ssControls.MoveGridRow(dgv, 1, True)
         Assert.Equal({"Apple", "pear", "FIG", "apple"}, GridColumn(dgv, 0))
         Assert.Equal("10", dgv.Rows(0).Cells(1).Value)
@@ -552,6 +574,10 @@ Public Class ControlsTests
         dgv.CurrentCell = dgv.Rows(0).Cells(0)
         ssControls.MoveGridRowTest(dgv, False)
         Assert.Equal({"FIG", "pear", "Apple", "apple"}, GridColumn(dgv, 0))
+        Dim dgvParts = PartsGrid()
+        dgvParts.CurrentCell = dgvParts.Rows(2).Cells(0)
+        ssControls.MoveGridRowTest(dgvParts, False)
+        Assert.Equal({"P1", "P2", "P3", Nothing}, GridColumn(dgvParts, 0))
     End Sub
 
     ' Job 19
@@ -591,6 +617,11 @@ Public Class ControlsTests
         Assert.Equal(0.0, ssControls.GetValueFromGridColumn(dgv, 1))
         ssControls.SetSelectedInGrid(dgv, 2, 0)
         Assert.Equal(-1, ssControls.GetSelectedIDFromGridRow(dgv, 2, 3))
+        dgv.Rows(1).Cells(2).Value = 1
+        ssControls.MoveGridRow(dgv, 1, True)
+        Assert.Equal(12.0, ssControls.GetSelectedNumericFromGridRow(dgv, 2, 3))
+        Assert.True(ssControls.GetValueFromCellAsBoolean(dgv.Rows(0).Cells(2)))
+        Assert.False(ssControls.GetValueFromCellAsBoolean(dgv.Rows(1).Cells(2)))
 
         Dim cell As New DataGridViewTextBoxCell()
         Assert.Equal("", ssControls.GetValueFromCellAsString(cell))

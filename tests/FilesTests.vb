@@ -146,7 +146,7 @@ Public Class FilesTests
     <Fact>
     Public Sub DialogsPickAFolderOrAFile()
         Using closer As New DialogCloser()
-            Assert.Equal(mstrRoot & "\", ssFileServices.ssGetFolderName("Pick a folder", mstrRoot))
+            Assert.Equal("", ssFileServices.ssGetFolderName("Pick a folder", mstrRoot))
             Assert.Equal("", ssFileServices.ssLocateFile("Pick a file", "CSV", True, mstrRoot))
             Application.DoEvents()
             Assert.Equal(2, closer.Closed)

@@ -32,9 +32,9 @@ Public Class OpSysTests
     <Fact>
     Public Sub SubstMapsAndUnmapsADrive()
         Dim strTable As String = Path.Combine(If(Environment.GetEnvironmentVariable("TMPDIR"), "/tmp"), "subst-drives")
-        Assert.True(ssOpSysServices.ssMapDrive("S", "server\share"))
+        Assert.True(ssOpSysServices.ssMapDrive("S", "nas01\Scanned Docs"))
         Threading.Thread.Sleep(1000)
-        Assert.Contains("S: => \\server\share", File.ReadAllText(strTable))
+        Assert.Contains("S: => \\nas01\Scanned Docs", File.ReadAllText(strTable))
         Assert.True(ssOpSysServices.ssUnMapDrive("S"))
         Threading.Thread.Sleep(1000)
         Assert.DoesNotContain("S: =>", File.ReadAllText(strTable))
@@ -66,6 +66,11 @@ Public Class OpSysTests
         Dim strSelf As String = Process.GetCurrentProcess().ProcessName
         Assert.True(ssOpSysServices.ssCheckProcessRunning(strSelf.Substring(0, 3), False, ""))
         Dim strCurrent As String = Environment.CurrentDirectory
+        Using closer As New DialogCloser()
+            Assert.False(ssOpSysServices.ssCheckProcessRunning("FenbeNixNoSuchProcess", True, "FenbeNixNoSuchProgram.exe"))
+            Application.DoEvents()
+            Assert.Equal(1, closer.Closed)
+        End Using
         Assert.False(ssOpSysServices.ssCheckProcessRunning("FenbeNixNoSuchProcess", True, "/bin/true"))
         Assert.Equal(strCurrent, Environment.CurrentDirectory)
         Assert.Equal(0, ssOpSysServices.GetProcessIDForWindowTitle("FenbeNix window that is not open"))

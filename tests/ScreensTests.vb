@@ -31,6 +31,8 @@ Public Class ScreensTests
             Assert.NotNull(Find(Of PictureBox)(frm, "picFenbeNix").Image)
             Assert.Equal("&Go", Find(Of Button)(frm, "btnOK").Text)
             Assert.Equal(120, Find(Of Button)(frm, "btnOK").Width)
+            frm.OKButtonDoubleWidth = False
+            Assert.Equal(60, Find(Of Button)(frm, "btnOK").Width)
             frm.FormComment = "Changed"
             frm.RefreshFormComment()
             Assert.Equal("Changed", Find(Of Label)(frm, "lblComment").Text)
@@ -159,6 +161,8 @@ Public Class ScreensTests
             frm.MasterWorkFormSize = sseMasterWorkFormSize.wfsFenbeNixWideAndTall
             frm.ResizeMasterForm(True)
             Assert.Equal(New Size(1024, 784), frm.Size)
+            frm.ActionButtonDoubleWidth = False
+            Assert.Equal(60, Find(Of Button)(frm, "btnAction").Width)
             Click(frm, "btnAction")
             Assert.Equal(1, intActions)
             Click(frm, "btnOK")

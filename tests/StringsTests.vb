@@ -80,6 +80,7 @@ Public Class StringsTests
     Public Sub FieldNamesEndingInIdKeepID()
         Assert.Equal("SpecID", ssStrings.CapitaliseFieldName("SPEC_ID"))
         Assert.Equal("OrderID", ssStrings.CapitaliseFieldName("ORDERID"))
+        Assert.Equal("ProviderID", ssStrings.CapitaliseFieldName("PROVIDERID"))
     End Sub
 
     ' Job 23
