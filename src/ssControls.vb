@@ -3163,6 +3163,7 @@ NextI:
         Dim dtTemp As New System.Data.DataTable
         Dim r As Int32
         Dim c, ColCounter As Int16
+        Dim lstTableCols As New List(Of Int16)
         ColCounter = 0
         If grdGrid.Rows.Count = 0 Then Return (dsData)
         For c = 0 To grdGrid.ColumnCount - 1
@@ -3179,6 +3180,7 @@ NextI:
             Else
                 Continue For
             End If
+            lstTableCols.Add(c)
             ' Take out any chars that can't be col-names (DataTable())
             sCol = Replace(sCol, "/", "_")              ' "/" -> "_"
             sCol = Replace(sCol, "\", "_")              ' "\" -> "_"
@@ -3192,9 +3194,8 @@ NextI:
                 If Not grdGrid.Rows(r).Visible Then Continue For
             End If
             Dim rwgrd As New ArrayList
-            For c = 0 To grdGrid.ColumnCount - 1
-                ' Only the columns that became table columns above give values.
-                If Not (TypeOf (grdGrid.Columns(c)) Is DataGridViewTextBoxColumn OrElse TypeOf (grdGrid.Columns(c)) Is DataGridViewComboBoxColumn OrElse TypeOf (grdGrid.Columns(c)) Is DataGridViewCheckBoxColumn) Then Continue For
+            ' Only the columns that became table columns above give values.
+            For Each c In lstTableCols
                 Try
                     rwgrd.Add(grdGrid.Rows.Item(r).Cells(c).Value)
                 Catch ex As Exception
