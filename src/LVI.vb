@@ -38,7 +38,7 @@ Public Class ListViewEx
 
     Public Structure NMHDR
         Public hwndFrom As IntPtr
-        Public idFrom As Integer
+        Public idFrom As IntPtr
         Public code As Integer
     End Structure
 
@@ -59,7 +59,7 @@ Public Class ListViewEx
         Public uOldState As Integer
         Public uChanged As Integer
         Public ptAction As POINT
-        Public lParam As Integer
+        Public lParam As IntPtr
     End Structure
 
     Protected Overrides Sub WndProc(ByRef m As Message)

@@ -5,6 +5,9 @@ Public Class frmDummy
 
     Public Sub New()
         InitializeComponent()
+        ' Each program keeps its own bounds under HKCU\Software\<product>\frmDummy.
+        mstrMyRegistryKey = Application.ProductName & "\" & Name
+        ssRegistryServices.ssCreateKeyInHKCU(mstrMyRegistryKey)
     End Sub
 
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -68,10 +68,6 @@ Public Class frmMasterDiary
 		btnAction.Text = Me.ActionButtonText
 		btnHelp.Text = Me.HelpButtonText
 
-		' A WebHelpURL assigned before the form loads is cleared here, so ShowWebHelp does nothing
-		' until WebHelpURL is set again after Load.
-		mstrWebHelpURL = ""
-
 		ResizeMasterForm()
 
 	End Sub

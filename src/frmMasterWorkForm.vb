@@ -90,10 +90,6 @@ Public Class frmMasterWorkForm
         btnAction.Text = ActionButtonText
         btnHelp.Text = HelpButtonText
 
-        ' Any WebHelpURL set before the form loads is cleared here, so it must be set after Load
-        ' or Help does nothing.
-        mstrWebHelpURL = ""
-
         'Size the Form
         ResizeMasterForm()
 

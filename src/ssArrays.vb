@@ -103,11 +103,12 @@ Public Class ssArrays
     End Function
     Public Shared Function ssGetSequenceFromArray(ByVal strArray As Array, ByVal strTest As String) As Integer
         Dim sidxCounter As Integer
-        ' Starting at -1 returns the match count minus one: no match gives -1, one match gives 0.
+        ' Returns the index of the first match, or -1 when there is none.
         ssGetSequenceFromArray = -1
         For sidxCounter = 0 To UBound(strArray)
             If strArray(sidxCounter) = strTest Then
-                ssGetSequenceFromArray = ssGetSequenceFromArray + 1
+                ssGetSequenceFromArray = sidxCounter
+                Exit For
             End If
         Next
     End Function
@@ -115,9 +116,9 @@ Public Class ssArrays
         Dim intCounter As Short
         Dim intMaxIndex As Integer
         ssMaxIndexInArray = 0
-        ' Only values above 0 can win, so an all-zero or all-negative array returns 0; the strict
-        ' > keeps the first of equal maxima, {3,7,7} gives 1.
-        intMaxIndex = 0
+        ' The running maximum starts below every value, so negatives can win; the strict > keeps
+        ' the first of equal maxima, {3,7,7} gives 1.
+        intMaxIndex = Integer.MinValue
         For intCounter = 0 To intIn.GetUpperBound(0)
             If intIn(intCounter) > intMaxIndex Then
                 intMaxIndex = intIn(intCounter)

@@ -14,9 +14,9 @@ Public Class ssControls
     Public Shared Function GetSizeFromMainForm(ByVal szMainForm As System.Drawing.Size, Optional ByVal intKeepExistingWidth As Integer = 0) As Size
         'Purpose: generic function to set possible child form sizes based on parent main win form size
         Dim szThis As New System.Drawing.Size
-        ' The branch depends on the first character of the OS version text alone, read as a
-        ' number. A first character that is not a digit makes Convert.ToInt16 throw.
-        If Convert.ToInt16(Left(My.Computer.Info.OSVersion, 1)) > 5 Then
+        ' The branch depends on the major OS version, so Windows Vista (6) and later, 10 included,
+        ' take the first pair of margins.
+        If Environment.OSVersion.Version.Major > 5 Then
             ' A non-zero intKeepExistingWidth is used as the width unchanged, and only the height
             ' is derived.
             If intKeepExistingWidth = 0 Then
@@ -44,6 +44,7 @@ Public Class ssControls
         Dim sngVModifier As Single = 1.0
         g = frm.CreateGraphics
         sngVModifier = sngVModifier * g.DpiX / 96  '96 = 100% (1), 120 = 125% (1.25) etc.
+        g.Dispose()
         Return sngVModifier
     End Function
 
@@ -57,6 +58,7 @@ Public Class ssControls
         Dim sngVModifier As Single = 1.0
         g = frm.CreateGraphics
         sngVModifier = sngVModifier * g.DpiX / 96  '96 = 100% (1), 120 = 125% (1.25) etc.
+        g.Dispose()
         ' Select Case on a Single matches exactly, so only DPI values that give exactly 1.0, 1.25
         ' or 1.5 reach those branches. Every other scale, including values below 1, goes to Case
         ' Else.
@@ -133,13 +135,10 @@ Public Class ssControls
     ''' </summary>
     Public Shared Sub ApplyFontToForm(ByVal frm As Form, ByVal strFontCode As String, ByVal dblFontSize As Double)
         'Purpose: takes the selected font and size and applies it to all controls on the main form if the user has a chosen font
-        Dim ctl As Control
         If strFontCode <> "" Then
-            ' ApplyFontToControl changes the children of each top-level control, not the top-level
-            ' control itself.
-            For Each ctl In frm.Controls
-                ApplyFontToControl(ctl, strFontCode, dblFontSize)
-            Next
+            ' ApplyFontToControl changes the children of the control it is given, so passing the
+            ' form reaches its top-level controls and everything inside them.
+            ApplyFontToControl(frm, strFontCode, dblFontSize)
         End If
     End Sub
 
@@ -2323,6 +2322,8 @@ NextI:
                 End If
             End If
         Next i
+        ' With nothing selected the quote is closed, so the result is ('').
+        If strText = "('" Then strText &= "'"
         strText &= ")"
         Return (strText)
     End Function
@@ -2482,6 +2483,7 @@ NextI:
     ''' <summary>
     ''' Each part is trimmed and quoted, so "A,B" with "," gives ('A','B'). With
     ''' strPrefixNumbersWith "X", a part "12" becomes 'X12'. An empty strIn gives ('').
+    ''' An apostrophe in a part is doubled, so "O'Neil" becomes 'O''Neil'.
     ''' </summary>
     Public Shared Function QueryStringFromList(ByVal strIn As String, ByVal strSeparator As String, Optional ByVal strPrefixNumbersWith As String = "") As String
         Dim i As Int32
@@ -2493,7 +2495,7 @@ NextI:
                     strArray(i) = strPrefixNumbersWith & Trim(strArray(i))
                 End If
             End If
-            strReturn &= "'" & Trim(strArray(i)) & "'"
+            strReturn &= "'" & Replace(Trim(strArray(i)), "'", "''") & "'"
             If i < strArray.GetUpperBound(0) Then
                 strReturn &= ","
             End If
@@ -3001,7 +3003,8 @@ NextI:
         Dim dsData As New System.Data.DataSet
         Dim dtTemp As New System.Data.DataTable
         dtTemp = DataTableFromListView(lvwControl)
-        dsData.Tables.Add(dtTemp)
+        ' An empty list view gives no table, so the data set is returned empty.
+        If dtTemp IsNot Nothing Then dsData.Tables.Add(dtTemp)
         Return (dsData)
     End Function
 
@@ -3227,7 +3230,7 @@ NextI:
         Next
         Dim newWidth As Integer
         newWidth = dgvToPop.Width - gridWidth
-        newWidth += dgvToPop.RowHeadersWidth
+        If dgvToPop.RowHeadersVisible Then newWidth -= dgvToPop.RowHeadersWidth
         If Not blnAllowShrink Then
             ' A negative remainder means the columns already overflow. Unless blnAllowShrink is
             ' set, widths are left unchanged.

@@ -95,9 +95,8 @@ Public Class ssDatesAndTimes
     Public Shared Function ssDateIsAfterTonight(ByVal dtIn As Date) As Boolean
 
         Dim dtAfterTonight As Date
-        ' The text is written day first and read back by the current culture's date order. A value
-        ' in the last second of today, such as 23:59:59.5, already counts as after tonight.
-        dtAfterTonight = Convert.ToDateTime(Format(Date.Today(), "dd/MM/yyyy 23:59:59"))
+        ' A value in the last second of today, such as 23:59:59.5, already counts as after tonight.
+        dtAfterTonight = Date.Today().Add(New TimeSpan(23, 59, 59))
 
         ssDateIsAfterTonight = False
         If Date.Compare(dtIn, dtAfterTonight) > 0 Then
@@ -412,7 +411,13 @@ Public Class ssDatesAndTimes
         ' day later.
         Select Case Weekday(Date.Today())
             Case 1 'sunday
-                intOffset = -7
+                ' On a Sunday the previous Monday-based week began thirteen days ago: -14 becomes
+                ' -13 after the +1 below.
+                If blnMonday Then
+                    intOffset = -14
+                Else
+                    intOffset = -7
+                End If
             Case 2 'monday
                 intOffset = -8
             Case 3 'tuesday
@@ -552,7 +557,13 @@ Public Class ssDatesAndTimes
         ' Sunday. blnMonday adds one day to that.
         Select Case Weekday(Date.Today())
             Case 1 'sunday
-                intOffset = 7
+                ' On a Sunday the next Monday-based week begins tomorrow: 0 becomes 1 after the +1
+                ' below.
+                If blnMonday Then
+                    intOffset = 0
+                Else
+                    intOffset = 7
+                End If
             Case 2 'monday
                 intOffset = 6
             Case 3 'tuesday
@@ -879,9 +890,7 @@ Public Class ssDatesAndTimes
         'Returns 01/01/2017 12:00:00AM from a value such as 01/01/2017 11:08:02PM
         ssDateWithZeroTime = dtIn
         Try
-            ' The text is read back by the current culture's date order. If that throws, dtIn
-            ' comes back with its time unchanged.
-            ssDateWithZeroTime = Convert.ToDateTime(Format(dtIn, "dd/MM/yyyy") & " 00:00AM")
+            ssDateWithZeroTime = dtIn.Date
         Catch ex As Exception
 
         End Try
@@ -894,9 +903,7 @@ Public Class ssDatesAndTimes
         'Returns 01/01/2017 & 00:00:00 from a (storable) value such as 01/01/2017 11:08:02PM
         ssDateWithoutTime = dtIn
         Try
-            ' The text is read back by the current culture's date order. If that throws, dtIn
-            ' comes back with its time unchanged.
-            ssDateWithoutTime = Convert.ToDateTime(Format(dtIn, "dd/MM/yyyy"))
+            ssDateWithoutTime = dtIn.Date
         Catch ex As Exception
 
         End Try

@@ -237,7 +237,7 @@ Public Class ssNumbers
     Public Shared Function ssCustomRound(ByVal dblIn As Double, Optional ByVal intDownLimit As Integer = 5, Optional ByVal blnReturn1ForLT1 As Boolean = False) As Double
         ' Whole values print without a point and are returned unchanged.
         If dblIn = 0 Then Return 0.0
-        If dblIn.ToString.Contains(".") = False Then Return dblIn
+        If dblIn.ToString(Globalization.CultureInfo.InvariantCulture).Contains(".") = False Then Return dblIn
 
         ' Any value below 1, including negatives, gives 1.
         If blnReturn1ForLT1 Then
@@ -245,14 +245,15 @@ Public Class ssNumbers
         End If
 
         Dim strBeforePoint, strAfterPoint As String
-        strBeforePoint = ssStrings.ssLeftOfChar(dblIn.ToString, ".")
-        strAfterPoint = "." & ssStrings.ssRightOfChar(dblIn.ToString, ".")
+        strBeforePoint = ssStrings.ssLeftOfChar(dblIn.ToString(Globalization.CultureInfo.InvariantCulture), ".")
+        strAfterPoint = "." & ssStrings.ssRightOfChar(dblIn.ToString(Globalization.CultureInfo.InvariantCulture), ".")
 
-        Dim dblAfterPoint As Double = Convert.ToDouble(strAfterPoint)
+        Dim dblAfterPoint As Double = Convert.ToDouble(strAfterPoint, Globalization.CultureInfo.InvariantCulture)
 
-        ' With the default limit of 5, 2.5 gives 3 and 2.49 gives 2.
+        ' With the default limit of 5, 2.5 gives 3 and 2.49 gives 2. Negatives round away from
+        ' zero in the same way, so -2.7 gives -3.
         If dblAfterPoint >= (intDownLimit / 10) Then
-            Return Convert.ToInt64(strBeforePoint) + 1
+            Return Convert.ToInt64(strBeforePoint) + Math.Sign(dblIn)
         Else
             Return Convert.ToInt64(strBeforePoint)
         End If

@@ -139,7 +139,7 @@ Public Class ssOpSysServices
                         Case 0
                             winVersion = "95.0"
                         Case 10
-                            If .Version.Revision.ToString() = "2222A" Then
+                            If .Version.Build = 2222 Then
                                 winVersion = "98.2"
                             Else
                                 winVersion = "98.1"
@@ -197,7 +197,7 @@ Public Class ssOpSysServices
                             winVersion = "Windows 95"
 
                         Case 10
-                            If .Version.Revision.ToString() = "2222A" Then
+                            If .Version.Build = 2222 Then
                                 winVersion = "Windows 98 Second Edition"
                             Else
                                 winVersion = "Windows 98"

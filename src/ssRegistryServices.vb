@@ -35,9 +35,11 @@ Public Class ssRegistryServices
         Dim tempArray(0) As String
 
         objReg = Microsoft.Win32.Registry.CurrentUser
-        objKey = objReg.OpenSubKey(strKey, True)
+        objKey = objReg.OpenSubKey(strKey, False)
         If objKey Is Nothing = False Then
-            Return objKey.GetSubKeyNames()
+            tempArray = objKey.GetSubKeyNames()
+            objKey.Close()
+            Return tempArray
         Else
             ' A missing key gives a one-element array holding "" rather than an empty array.
             tempArray(0) = ""
@@ -53,7 +55,9 @@ Public Class ssRegistryServices
         objKey = objReg.OpenSubKey("SOFTWARE", True)
         tempKey = objKey.OpenSubKey(strKey)
         If tempKey Is Nothing Then
-            objKey.CreateSubKey(strKey)
+            objKey.CreateSubKey(strKey).Close()
+        Else
+            tempKey.Close()
         End If
         objKey.Close()
     End Sub
@@ -62,7 +66,7 @@ Public Class ssRegistryServices
         Dim tempstr As String
 
         Try
-            objKey = Registry.CurrentUser.OpenSubKey("Software\" & strKey, True)
+            objKey = Registry.CurrentUser.OpenSubKey("Software\" & strKey, False)
             tempstr = objKey.GetValue(strStringValue, "")
             objKey.Close()
             ' With blnAllowZLS True, a stored "" is returned as is. A missing value also returns
@@ -102,7 +106,9 @@ Public Class ssRegistryServices
         Dim objKey As RegistryKey
         Dim strReturn(0) As String
         Dim i As Short
-        objKey = Registry.CurrentUser.OpenSubKey("Software\" & strKey, True)
+        objKey = Registry.CurrentUser.OpenSubKey("Software\" & strKey, False)
+        ' A missing key gives the one-element array holding Nothing.
+        If objKey Is Nothing Then Return strReturn
         ' Element 0 is never filled, so the result has ValueCount + 1 slots. Names are built as
         ' prefix plus number, not read from the key. For example, ValueCount 2 with prefix "Item"
         ' gives {Nothing, "Item1|a", "Item2|b"}. A missing numbered name still yields "ItemN|".
@@ -110,6 +116,7 @@ Public Class ssRegistryServices
             ReDim Preserve strReturn(i)
             strReturn(i) = strStringValue & i.ToString & "|" & objKey.GetValue(strStringValue & i.ToString)
         Next
+        objKey.Close()
         Return strReturn
     End Function
 
@@ -124,7 +131,9 @@ Public Class ssRegistryServices
         objKey = objReg.OpenSubKey("SOFTWARE", True)
         tempKey = objKey.OpenSubKey(strKey)
         If tempKey Is Nothing Then
-            objKey.CreateSubKey(strKey)
+            objKey.CreateSubKey(strKey).Close()
+        Else
+            tempKey.Close()
         End If
         objKey.Close()
     End Sub
@@ -133,7 +142,7 @@ Public Class ssRegistryServices
         Dim tempstr As String
 
         Try
-            objKey = Registry.LocalMachine.OpenSubKey("Software\" & strKey, True)
+            objKey = Registry.LocalMachine.OpenSubKey("Software\" & strKey, False)
             tempstr = objKey.GetValue(strStringValue, "")
             objKey.Close()
             If tempstr = "" Then tempstr = strDefault
@@ -146,6 +155,10 @@ Public Class ssRegistryServices
         Dim objReg As RegistryKey
         Dim objKey As RegistryKey
 
+        ' SetValue rejects Nothing, so it is stored as "", as in ssWriteKeyInHKCU.
+        If strValue Is Nothing Then
+            strValue = ""
+        End If
         objReg = Microsoft.Win32.Registry.LocalMachine
         objKey = objReg.OpenSubKey("Software\" & strKey, True)
         objKey.SetValue(strStringValue, strValue)

@@ -565,8 +565,8 @@ Public Class ssStrings
     Public Shared Function ssFrontPad(strIn As String, strPadChar As String, intLength As Integer) As String
         ' pads string on left/FRONT until passee length achieved
         Dim strOut As String = strIn
-        If strIn.Length < intLength Then
-            While strOut.Length <> intLength
+        If strIn.Length < intLength And strPadChar <> "" Then
+            While strOut.Length < intLength
                 strOut = strPadChar & strOut
             End While
         End If
@@ -1615,7 +1615,9 @@ NoCapitalise:
             cs.FlushFinalBlock()
             Return Convert.ToBase64String(ms.ToArray())
         Catch ex As Exception
-            Return ex.Message
+            ' A failure, such as a key shorter than eight bytes, gives "" and never a message that
+            ' could be stored as the cipher text.
+            Return ""
         End Try
     End Function
     Public Shared Function ssNetDecrypt(strText As String, sDecrKey As String) As String
@@ -1634,7 +1636,9 @@ NoCapitalise:
             Dim enc As Encoding = Encoding.UTF8
             Return enc.GetString(ms.ToArray())
         Catch ex As Exception
-            Return ex.Message
+            ' A wrong or short key, or damaged input, gives "" rather than a message that could
+            ' pass for the plain text.
+            Return ""
         End Try
     End Function
     Public Shared Function ssCreateOneWayHash(strIn As String) As String

@@ -15,12 +15,13 @@ Public Class ssXML
         'Add in the default value (ERROR maybe?)
         'Declare the result
         Dim strResult As String = ""
+        Dim XMLReadme As XmlTextReader = Nothing
 
         Try
 
             'Create an object of XMLTextReader
             'Load the file (Or in future XML formatted DB field!)
-            Dim XMLReadme = New XmlTextReader(strFile)
+            XMLReadme = New XmlTextReader(strFile)
             ' This first Read moves onto the first node, often the XML declaration.
             XMLReadme.Read()
 
@@ -34,8 +35,6 @@ Public Class ssXML
                 If XMLReadme.IsStartElement() = False Then
                     Exit Do
                 End If
-
-                XMLReadme.Read()
 
                 ' GetAttribute returns Nothing when the attribute is absent, so the result can be
                 ' Nothing rather than "".
@@ -51,6 +50,9 @@ Public Class ssXML
                                 "Melviza", _
                                 MessageBoxButtons.OK, _
                                 MessageBoxIcon.Exclamation)
+        Finally
+            ' Closes the file also when reading fails part way.
+            If XMLReadme IsNot Nothing Then XMLReadme.Close()
         End Try
 
         Return strResult

@@ -367,6 +367,7 @@ Public Class ControlsTests
         Assert.Equal({"1", "3"}, ssControls.GenerateStringArrayFromListBoxSelectedValues(lstBound, ",", True))
         Assert.Equal("('1', '3')", ssControls.GenerateSelectStringFromListBoxSelectedValues(lstBound))
         Assert.Equal("('AB','P12','P7')", ssControls.QueryStringFromList("AB, 12, 7", ",", "P"))
+        Assert.Equal("('O''Neil','AB')", ssControls.QueryStringFromList("O'Neil,AB", ","))
     End Sub
 
     <Fact>
@@ -374,6 +375,7 @@ Public Class ControlsTests
         Dim lstBound = BoundList()
         Assert.Equal("", ssControls.GetListBoxString(lstBound, True, True))
         Assert.Equal("", ssControls.GetListBoxString(FruitList(), False, True))
+        Assert.Equal("('')", ssControls.GenerateSelectStringFromListBoxSelectedValues(lstBound))
     End Sub
 
     ' Job 15
@@ -505,6 +507,7 @@ Public Class ControlsTests
         Assert.Equal("Qty_Box", dt.Columns(1).ColumnName)
         Assert.Equal(5, ssControls.DataSetFromListView(lv).Tables(0).Rows.Count)
         Assert.Null(ssControls.DataTableFromListView(New ListView()))
+        Assert.Empty(ssControls.DataSetFromListView(New ListView()).Tables)
     End Sub
 
     Private Shared Function FruitGrid() As DataGridView
@@ -654,7 +657,7 @@ Public Class ControlsTests
         ssControls.HideGridColumn(dgv, "colID")
         Dim intVisible As Integer = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width)
         ssControls.PadGridColumns(dgv, 0, True, 0)
-        Assert.Equal(600 + 40, dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width))
+        Assert.Equal(600 - 40, dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width))
         ssControls.SetGridStyle(dgv, 40, 30, 0, True, True, 10, 5)
         Assert.False(dgv.Columns(0).Visible)
         dgv.Rows(0).Cells(0).Selected = True

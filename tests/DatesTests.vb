@@ -43,7 +43,10 @@ Public Class DatesTests
         Assert.Equal(dtSunday, ssDatesAndTimes.ssThisWeekStart())
         Assert.Equal(dtSunday.AddDays(-7), ssDatesAndTimes.ssLastWeekStart())
         Assert.Equal(dtSunday.AddDays(7), ssDatesAndTimes.ssNextWeekStart())
-        Assert.Equal(dtSunday.AddDays(8), ssDatesAndTimes.ssNextWeekStart(True))
+        ' Monday-based weeks, which start six days back on a Sunday.
+        Dim dtMonday As Date = ssDatesAndTimes.ssThisWeekStart(dtToday, True)
+        Assert.Equal(dtMonday.AddDays(-7), ssDatesAndTimes.ssLastWeekStart(True))
+        Assert.Equal(dtMonday.AddDays(7), ssDatesAndTimes.ssNextWeekStart(True))
         Assert.Equal(ssDatesAndTimes.ssFridayOfThisWeek(dtToday), ssDatesAndTimes.ssThisFriday())
         Assert.Equal(dtToday.AddDays(1), ssDatesAndTimes.ssTomorrow())
         Assert.Equal(dtToday.AddDays(-1), ssDatesAndTimes.ssYesterday())
@@ -81,6 +84,21 @@ Public Class DatesTests
         Assert.Equal(New Date(2023, 4, 1), ssDatesAndTimes.ssFirstDayOfThisQuarter(New Date(2023, 5, 31)))
         Assert.Equal(New Date(2023, 6, 30), ssDatesAndTimes.ssLastDayOfThisQuarter(New Date(2023, 5, 31)))
         Assert.Equal(New Date(2023, 9, 30), ssDatesAndTimes.ssLastDayOfThisQuarter(New Date(2023, 8, 31)))
+    End Sub
+
+    <Fact>
+    Public Sub MonthFirstCultureKeepsDatesWhole()
+        Dim ciSaved As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Dim dt As New Date(2016, 2, 15, 14, 11, 8)
+            Assert.Equal(dt.Date, ssDatesAndTimes.ssDateWithZeroTime(dt))
+            Assert.Equal(dt.Date, ssDatesAndTimes.ssDateWithoutTime(dt))
+            Assert.False(ssDatesAndTimes.ssDateIsAfterTonight(Date.Today.AddHours(12)))
+            Assert.True(ssDatesAndTimes.ssDateIsAfterTonight(Date.Today.AddDays(1)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciSaved
+        End Try
     End Sub
 
     ' Job 30

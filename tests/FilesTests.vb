@@ -193,6 +193,7 @@ Public Class FilesTests
             Assert.Equal({Nothing, "Item1|a", "Item2|b"}, ssRegistryServices.ssGetKeyValueListinHKCU(strKey, "Item"))
             Assert.Equal({"Other", "Registry"}, ssRegistryServices.ssGetSubKeyNameList("Software\FenbeNixTests").OrderBy(Function(s) s.ToLower).Select(Function(s) If(s.ToLower = "other", "Other", "Registry")))
             Assert.Equal({""}, ssRegistryServices.ssGetSubKeyNameList("Software\FenbeNixTestsMissing"))
+            Assert.Equal({Nothing}, ssRegistryServices.ssGetKeyValueListinHKCU("FenbeNixTestsMissing", "Item"))
         Finally
             ssRegistryServices.ssDeleteKeyInHKCU(strKey)
             ssRegistryServices.ssDeleteKeyInHKCU("FenbeNixTests\Other")
@@ -217,6 +218,8 @@ Public Class FilesTests
         File.WriteAllText(strFile, "<?xml version=""1.0""?><config><settings version=""2""><name>Main</name><name>Spare</name></settings></config>")
         File.WriteAllText(InRoot("version.xml"), "<?xml version=""1.0""?><config><settings version=""2""/></config>")
         Assert.Equal("2", ssXML.XMLByReader(InRoot("version.xml"), "version"))
+        File.WriteAllText(InRoot("root.xml"), "<?xml version=""1.0""?><settings version=""3""/>")
+        Assert.Equal("3", ssXML.XMLByReader(InRoot("root.xml"), "version"))
         Assert.Equal("Spare", ssXML.XMLbyDoc(strFile, "/config/settings/name"))
         Assert.Equal("MainSpare", ssXML.XMLbyPath(strFile, "/config/settings"))
         Assert.Equal("", ssXML.XMLbyPath(strFile, "/config/none"))

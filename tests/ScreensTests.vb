@@ -33,6 +33,8 @@ Public Class ScreensTests
             Assert.Equal(120, Find(Of Button)(frm, "btnOK").Width)
             frm.OKButtonDoubleWidth = False
             Assert.Equal(60, Find(Of Button)(frm, "btnOK").Width)
+            frm.ActionButtonDoubleWidth = False
+            Assert.Equal(60, Find(Of Button)(frm, "btnAction").Width)
             frm.FormComment = "Changed"
             frm.RefreshFormComment()
             Assert.Equal("Changed", Find(Of Label)(frm, "lblComment").Text)
@@ -69,11 +71,13 @@ Public Class ScreensTests
     Public Sub DiaryKeepsItsMinimumSize()
         Dim intActions As Integer = 0
         Using frm As New frmMasterDiary() With {.FormCaption = "Diary", .MasterDiarySize = sseMasterDiarySize.dysMedium,
-                                              .ActionButtonVisible = True, .OKButtonVisible = True, .CommentsButtonAlwaysHidden = True}
+                                              .ActionButtonVisible = True, .OKButtonVisible = True, .CommentsButtonAlwaysHidden = True,
+                                              .WebHelpURL = "https://help.example/diary"}
             AddHandler frm.TakeActionNow, Sub() intActions += 1
             frm.Size = New Size(300, 200)
             frm.Show()
             Application.DoEvents()
+            Assert.Equal("https://help.example/diary", frm.WebHelpURL)
             Assert.True(frm.Width >= 840 AndAlso frm.Height >= 650, frm.Size.ToString())
             Assert.False(Find(Of Button)(frm, "btnComment").Visible)
             frm.MasterDiarySize = sseMasterDiarySize.dysSmall
@@ -152,17 +156,21 @@ Public Class ScreensTests
     <Fact>
     Public Sub WorkFormKeepsItsMinimumSizeOnceShown()
         Dim intActions As Integer = 0
-        Using frm As New frmMasterWorkForm() With {.MasterWorkFormSize = sseMasterWorkFormSize.wfsLarge, .ActionButtonVisible = True, .OKButtonVisible = True}
+        Using frm As New frmMasterWorkForm() With {.MasterWorkFormSize = sseMasterWorkFormSize.wfsLarge, .ActionButtonVisible = True, .OKButtonVisible = True,
+                                                   .WebHelpURL = "https://help.example/work"}
             AddHandler frm.TakeActionNow, Sub() intActions += 1
             frm.Size = New Size(300, 200)
             frm.Show()
             Application.DoEvents()
+            Assert.Equal("https://help.example/work", frm.WebHelpURL)
             Assert.True(frm.Width >= 1000 AndAlso frm.Height >= 775, frm.Size.ToString())
             frm.MasterWorkFormSize = sseMasterWorkFormSize.wfsFenbeNixWideAndTall
             frm.ResizeMasterForm(True)
             Assert.Equal(New Size(1024, 784), frm.Size)
             frm.ActionButtonDoubleWidth = False
             Assert.Equal(60, Find(Of Button)(frm, "btnAction").Width)
+            frm.OKButtonDoubleWidth = False
+            Assert.Equal(60, Find(Of Button)(frm, "btnOK").Width)
             Click(frm, "btnAction")
             Assert.Equal(1, intActions)
             Click(frm, "btnOK")
@@ -175,8 +183,10 @@ Public Class ScreensTests
     <Fact>
     Public Sub DummyFormRemembersItsBounds()
         EnsureSoftwareKeys()
+        Dim strKey As String = Nothing
         Try
             Using frm As New frmDummy()
+                strKey = CStr(GetType(frmDummy).GetField("mstrMyRegistryKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm))
                 frm.Show()
                 frm.Bounds = New Rectangle(40, 30, 500, 400)
                 Application.DoEvents()
@@ -189,18 +199,16 @@ Public Class ScreensTests
                 Assert.Equal(FormWindowState.Normal, frm.WindowState)
                 frm.Close()
             End Using
-            ssRegistryServices.ssWriteKeyInHKCU(Nothing, "Max", "True")
+            Assert.EndsWith("\frmDummy", strKey)
+            Assert.Equal("40", ssRegistryServices.ssReadKeyInHKCU(strKey, "Left"))
+            ssRegistryServices.ssWriteKeyInHKCU(strKey, "Max", "True")
             Using frm As New frmDummy()
                 AddHandler frm.Shown, Sub() Assert.Equal(FormWindowState.Maximized, frm.WindowState)
                 frm.Show()
                 Application.DoEvents()
             End Using
         Finally
-            Using key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                For Each strName In {"Max", "Top", "Left", "Height", "Width"}
-                    key.DeleteValue(strName, False)
-                Next
-            End Using
+            If strKey IsNot Nothing Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\" & strKey, False)
         End Try
     End Sub
 
@@ -208,15 +216,19 @@ Public Class ScreensTests
     Private Class ListViewExUnderTest
         Inherits ListViewEx
 
+        ''' <summary>
+        ''' Lays out NMLISTVIEW as the native list view does: NMHDR holds a window handle, a
+        ''' pointer-sized id and the code, padded to pointer size; iItem, uNewState and uChanged follow.
+        ''' </summary>
         Public Function Notify(intItem As Integer) As IntPtr
-            Dim nm As New NMLISTVIEW()
-            nm.hdr.code = LVN_ITEMCHANGING
-            nm.iItem = intItem
-            nm.uChanged = LVIF_STATE
-            nm.uNewState = LVIS_SELECTED
-            Dim ptr As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(nm))
+            Dim intHeader As Integer = 3 * IntPtr.Size
+            Dim ptr As IntPtr = Marshal.AllocHGlobal(128)
             Try
-                Marshal.StructureToPtr(nm, ptr, False)
+                Marshal.Copy(New Byte(127) {}, 0, ptr, 128)
+                Marshal.WriteInt32(ptr, 2 * IntPtr.Size, LVN_ITEMCHANGING)
+                Marshal.WriteInt32(ptr, intHeader, intItem)
+                Marshal.WriteInt32(ptr, intHeader + 8, LVIS_SELECTED)
+                Marshal.WriteInt32(ptr, intHeader + 16, LVIF_STATE)
                 Dim m As Message = Message.Create(Handle, OCM_NOTIFY, IntPtr.Zero, ptr)
                 WndProc(m)
                 Return m.Result

@@ -143,6 +143,8 @@ Public Class StringsTests
         Dim strNet As String = ssStrings.ssNetEncrypt("Pay £5", "k3y-12345")
         Assert.Equal("Pay £5", ssStrings.ssNetDecrypt(strNet, "k3y-12345"))
         Assert.NotEqual("Pay £5", ssStrings.ssNetDecrypt(strNet, "other-key"))
+        Assert.Equal("", ssStrings.ssNetEncrypt("Pay £5", "k3y"))
+        Assert.Equal("", ssStrings.ssNetDecrypt(strNet, "k3y"))
         Dim strHash As String = ssStrings.ssCreateOneWayHash("password")
         Assert.Equal(128, strHash.Length)
         Assert.Equal(strHash, ssStrings.ssCreateOneWayHash("password"))
@@ -200,6 +202,7 @@ Public Class StringsTests
         Assert.Equal(-2.5, ssNumbers.ssAvoidFloatingPointIssues(-2.5))
         Assert.Equal(-3.0, ssNumbers.ssAvoidFloatingPointIssues(-2.995))
         Assert.Equal(1.1, ssNumbers.ssRoundUp(1.1, 2))
+        Assert.Equal(-3.0, ssNumbers.ssCustomRound(-2.7))
     End Sub
 
     ' Job 27
@@ -213,7 +216,7 @@ Public Class StringsTests
         Assert.Equal("", ssArrays.ssSplitStringOnChar("a,b", ",", 5))
         Assert.Equal({"a", "b"}, ssArrays.ssCreateArrayOnChar("a, b", ",", True))
         Assert.True(ssArrays.ssIsInArray("b", {"a", "b"}))
-        Assert.Equal(1, ssArrays.ssGetSequenceFromArray({"a", "b", "a"}, "a"))
+        Assert.Equal(5, ssArrays.ssGetSequenceFromArray({"a", "b", "c", "d", "e", "f"}, "f"))
         Assert.Equal(-1, ssArrays.ssGetSequenceFromArray({"a"}, "z"))
         Assert.Equal(1, ssArrays.ssMaxIndexInArray({3, 7, 7}))
         ssArrays.ssPrintIndexAndValues({1, 2})
