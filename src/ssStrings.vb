@@ -1644,11 +1644,11 @@ NoCapitalise:
     Public Shared Function ssCreateOneWayHash(strIn As String) As String
         ' ['https://www.experts-exchange.com/questions/10278983/Creating-PasswordHash-.html'] 
         Dim strOut As String
-        Dim bing As New SHA512Managed
-        Dim thing As Byte() = bing.ComputeHash(System.Text.Encoding.ASCII.GetBytes(strIn))
+        Dim objSHA512 As New SHA512Managed
+        Dim byHash As Byte() = objSHA512.ComputeHash(System.Text.Encoding.ASCII.GetBytes(strIn))
         Dim builder = New StringBuilder()
-        For A As Integer = 0 To thing.Length - 1
-            builder.Append(thing(A).ToString("x2"))
+        For A As Integer = 0 To byHash.Length - 1
+            builder.Append(byHash(A).ToString("x2"))
         Next
         strOut = builder.ToString()
 

@@ -15,35 +15,35 @@ Public Class ssXML
         'Add in the default value (ERROR maybe?)
         'Declare the result
         Dim strResult As String = ""
-        Dim XMLReadme As XmlTextReader = Nothing
+        Dim xmlReader As XmlTextReader = Nothing
 
         Try
 
             'Create an object of XMLTextReader
             'Load the file (Or in future XML formatted DB field!)
-            XMLReadme = New XmlTextReader(strFile)
+            xmlReader = New XmlTextReader(strFile)
             ' This first Read moves onto the first node, often the XML declaration.
-            XMLReadme.Read()
+            xmlReader.Read()
 
 
             'Loop through the nodes
-            Do While XMLReadme.EOF = False
-                XMLReadme.Read()
+            Do While xmlReader.EOF = False
+                xmlReader.Read()
 
                 ' IsStartElement skips whitespace and comments first. The loop ends at the first
                 ' node that is not a start element.
-                If XMLReadme.IsStartElement() = False Then
+                If xmlReader.IsStartElement() = False Then
                     Exit Do
                 End If
 
                 ' GetAttribute returns Nothing when the attribute is absent, so the result can be
                 ' Nothing rather than "".
-                strResult = XMLReadme.GetAttribute(strPattern)
+                strResult = xmlReader.GetAttribute(strPattern)
 
             Loop
 
             'Close the reader
-            XMLReadme.Close()
+            xmlReader.Close()
 
         Catch ex As Exception
             MessageBox.Show("XMLByReader Function couldn't get text from XML.", _
@@ -52,7 +52,7 @@ Public Class ssXML
                                 MessageBoxIcon.Exclamation)
         Finally
             ' Closes the file also when reading fails part way.
-            If XMLReadme IsNot Nothing Then XMLReadme.Close()
+            If xmlReader IsNot Nothing Then xmlReader.Close()
         End Try
 
         Return strResult
