@@ -364,7 +364,7 @@ Public Class frmMasterDiary
 		Set(ByVal Value As sseMasterDiarySize)
 			mintMasterDiarySize = Value
 			' A value other than the three sizes keeps the previous minimums.
-			Select Case CShort(mintMasterDiarySize)
+			Select Case mintMasterDiarySize
 				Case sseMasterDiarySize.dysLarge
 					mintMinWidth = 1000
 					mintMinHeight = 775

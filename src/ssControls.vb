@@ -2097,7 +2097,7 @@ Public Class ssControls
         Dim i As Integer
         Dim strTemp As String = ""
         Dim strTemp2 As String = ""
-        Dim intList(0) As String
+        Dim intList(0) As Integer
         Dim strList As String
         Dim shtN As Int16
         Dim blnNullFound As Boolean = False
@@ -2118,7 +2118,7 @@ Public Class ssControls
                 ' ends in MultiSimple mode with its saved selections reselected by display text.
                 ctlList.SelectionMode = SelectionMode.One
                 For i = 0 To shtN
-                    .SetSelected(CType(intList(i).ToString, Integer), True)
+                    .SetSelected(intList(i), True)
                     If blnForInClause Then
                         If Not blnValuesAreNumeric Then
                             strTemp2 &= "'"

@@ -257,27 +257,27 @@ Public Class ssOpSysServices
     ''' ranges do not overlap, so the order of the tests does not matter.
     ''' </summary>
     Public Shared Function GetWindowsVersionNumberAsDouble() As Double
-        Dim winVersion As String = CStr(0)
+        Dim winVersion As Double = 0
 
         Dim osVersion As Version = System.Environment.OSVersion.Version
 
         If osVersion.Build >= 10240 Then
-            winVersion = CStr(10)
+            winVersion = 10
         End If
 
         If osVersion.Build <= 10000 And osVersion.Build >= 8000 Then
-            winVersion = CStr(8)
+            winVersion = 8
         End If
 
         If osVersion.Build >= 7600 And osVersion.Build < 8000 Then
-            winVersion = CStr(7)
+            winVersion = 7
         End If
 
         If osVersion.Build < 7600 Then
-            winVersion = CStr(0)
+            winVersion = 0
         End If
 
-        GetWindowsVersionNumberAsDouble = CDbl(winVersion)
+        GetWindowsVersionNumberAsDouble = winVersion
 
     End Function
 
@@ -325,7 +325,7 @@ Public Class ssOpSysServices
         Dim lngBuffSize As Integer
 
         Try
-            strBuff = New String(CChar(Chr(32)), 100)
+            strBuff = New String(Chr(32), 100)
             lngBuffSize = 100
             ' This two-argument call binds to the advapi32 GetUserName declaration, not to this
             ' function, so it does not recurse.
