@@ -31,7 +31,6 @@ Public Class ssData
     ''' </summary>
     Public Shared Function CreateEmptyDataset() As DataSet
         Dim dsOut As New DataSet()
-        Dim aRow(1) As String
         Dim dtCurrent As New DataTable
         dtCurrent.Columns.Add("Code")
         dtCurrent.Columns.Add("Description")

@@ -480,7 +480,6 @@ Public Class ssDatesAndTimes
 
     Public Shared Function ssThisWeekStart(ByVal dtIn As Date, Optional ByVal blnMonday As Boolean = False) As DateTime
 
-        Dim dtNow As DateTime = dtIn
         Dim intOffset As Integer
 
         Select Case Weekday(dtIn)
@@ -511,7 +510,7 @@ Public Class ssDatesAndTimes
         End If
 
 
-        Return dtNow.AddDays(intOffset).Date
+        Return dtIn.AddDays(intOffset).Date
 
 
     End Function
@@ -522,7 +521,6 @@ Public Class ssDatesAndTimes
 
     Public Shared Function ssFridayOfThisWeek(ByVal dtIn As Date) As Date
 
-        Dim dtNow As DateTime = dtIn
         Dim intOffset As Integer
 
         ' Saturday goes forward six days to the next Friday, never back a day. Saturday and the
@@ -544,7 +542,7 @@ Public Class ssDatesAndTimes
                 intOffset = 6
         End Select
 
-        Return dtNow.AddDays(intOffset).Date
+        Return dtIn.AddDays(intOffset).Date
 
     End Function
 

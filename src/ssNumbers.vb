@@ -87,7 +87,7 @@ Public Class ssNumbers
 
         Select Case Right(strAfterPoint, 1)
             Case "0", "1", "2", "3", "4"
-                strHundreds = strHundreds
+                ' Rounds down: the hundredths stay as they are.
             Case "5", "6", "7", "8", "9"
                 ' Counted in whole hundredths, so the carry reaches the units: 2.995 gives 3.
                 Return (Val(strBeforePoint & strHundreds) + Math.Sign(dblIn)) / 100

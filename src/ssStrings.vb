@@ -500,7 +500,6 @@ Public Class ssStrings
         If InStr(1, strOut, Chr(13)) > 0 Then
             For intPos = 1 To Len(strOut)
                 If Mid(strOut, intPos, 1) = Chr(13) Then
-                    Mid(strOut, intPos, 1) = Chr(13)
                     Mid(strOut, intPos, 1) = Chr(9)
                 End If
             Next

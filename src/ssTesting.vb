@@ -166,7 +166,6 @@ Public Class ssTesting
             If strPC = ssTestPC Then
 
                 bAllowPseudoTestMode = True
-                bAllowPseudoTestMode = True
 
             ElseIf strPC = ssDevLaptopOld Then
 
@@ -174,7 +173,6 @@ Public Class ssTesting
 
             ElseIf strPC = ssDevPCOld Then
 
-                bAllowPseudoTestMode = True
                 bAllowPseudoTestMode = True
 
             End If
