@@ -405,7 +405,7 @@ Public Class ssOpSysServices
         ' Open a file
         Dim ll_rc As Long
 
-        ll_rc = CLng(ShellExecuteA(IntPtr.Zero, "Open", as_filename, vbNullString, vbNullString, 1))
+        ll_rc = CLng(ShellExecuteA(IntPtr.Zero, "Open", as_filename, vbNullString, vbNullString, ShowWindowEnum.ShowNormal))
 
         ' ShellExecute returns a value above 32 on success and an error code of 32 or less on
         ' failure. This maps it to 1 or -1.
@@ -424,7 +424,7 @@ Public Class ssOpSysServices
         Dim ll_rc As Long
 
         ' Works only if the file type has a Print verb registered.
-        ll_rc = CLng(ShellExecuteA(IntPtr.Zero, "Print", as_filename + vbNullChar, vbNullString, vbNullString, 1))
+        ll_rc = CLng(ShellExecuteA(IntPtr.Zero, "Print", as_filename + vbNullChar, vbNullString, vbNullString, ShowWindowEnum.ShowNormal))
 
         If ll_rc > 32 Then
             Return 1
