@@ -114,14 +114,14 @@ Public Class ssArrays
     End Function
     Public Shared Function ssMaxIndexInArray(ByVal intIn() As Integer) As Integer
         Dim intCounter As Short
-        Dim intMaxIndex As Integer
+        Dim intMaxValue As Integer
         ssMaxIndexInArray = 0
         ' The running maximum starts below every value, so negatives can win; the strict > keeps
         ' the first of equal maxima, {3,7,7} gives 1.
-        intMaxIndex = Integer.MinValue
+        intMaxValue = Integer.MinValue
         For intCounter = 0 To intIn.GetUpperBound(0)
-            If intIn(intCounter) > intMaxIndex Then
-                intMaxIndex = intIn(intCounter)
+            If intIn(intCounter) > intMaxValue Then
+                intMaxValue = intIn(intCounter)
                 ssMaxIndexInArray = intCounter
             End If
         Next

@@ -492,9 +492,9 @@ Public Class ssFileServices
                                            Optional blnForceIfFileMayNotExist As Boolean = False) As String
         'Returns a filename with a free suffix in form [#] if the file
         'exists, or just the original string
-        Dim strFileName1 As String
+        Dim strReversedName As String
+        Dim strPathAndName As String
         Dim strExtension As String
-        Dim strFilePath As String
         Dim intCount As Integer = 1
 
         ssAddFreeSuffix = strFileName
@@ -508,17 +508,17 @@ ForceSuffix:
             ' Each pass rebuilds from the original strFileName rather than the last candidate, so
             ' counters replace each other instead of piling up. The loop tries 1, 2, 3 and so on
             ' until Dir finds no file of that name.
-            strFileName1 = ssStrings.ssReverseString(strFileName)
-            strExtension = ssStrings.ssRightOfChar(strFileName1, ".")
-            strFilePath = ssStrings.ssLeftOfChar(strFileName1, ".")
+            strReversedName = ssStrings.ssReverseString(strFileName)
+            strPathAndName = ssStrings.ssRightOfChar(strReversedName, ".")
+            strExtension = ssStrings.ssLeftOfChar(strReversedName, ".")
+            strPathAndName = ssStrings.ssReverseString(strPathAndName)
             strExtension = ssStrings.ssReverseString(strExtension)
-            strFilePath = ssStrings.ssReverseString(strFilePath)
             If blnExcelFriendly Then
-                ssAddFreeSuffix = strExtension & "{" & intCount.ToString & "}." & strFilePath
+                ssAddFreeSuffix = strPathAndName & "{" & intCount.ToString & "}." & strExtension
             ElseIf blnRalraniaFriendly Then
-                ssAddFreeSuffix = strExtension & "_" & intCount.ToString & "." & strFilePath
+                ssAddFreeSuffix = strPathAndName & "_" & intCount.ToString & "." & strExtension
             Else
-                ssAddFreeSuffix = strExtension & "[" & intCount.ToString & "]." & strFilePath
+                ssAddFreeSuffix = strPathAndName & "[" & intCount.ToString & "]." & strExtension
             End If
             If blnForceIfFileMayNotExist Then Exit While
             intCount += 1
@@ -902,12 +902,12 @@ ExitPoint:
         'Given a fully pathed file name in url string format, return the file name
         'Do not check to see if file exists- as this is used
         'For Read-Only developmental functions
-        Dim strFile_Path As String
+        Dim strFile_Name As String
         Dim iPosn As Integer
 
         'Reverse the file path and find the first /
-        strFile_Path = StrReverse(strFileandPath)
-        iPosn = InStr(strFile_Path, "/")
+        strFile_Name = StrReverse(strFileandPath)
+        iPosn = InStr(strFile_Name, "/")
         If iPosn < 1 Then
             ssFileNameFromURLString = strFileandPath
             Exit Function
@@ -915,10 +915,10 @@ ExitPoint:
 
         'Extract off file name and first /
         iPosn = iPosn - 1
-        strFile_Path = Microsoft.VisualBasic.Left(strFile_Path, iPosn)
+        strFile_Name = Microsoft.VisualBasic.Left(strFile_Name, iPosn)
 
-        strFile_Path = StrReverse(strFile_Path)
-        ssFileNameFromURLString = strFile_Path
+        strFile_Name = StrReverse(strFile_Name)
+        ssFileNameFromURLString = strFile_Name
     End Function
 
     ''' <summary>

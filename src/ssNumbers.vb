@@ -135,17 +135,17 @@ Public Class ssNumbers
     ''' </summary>
     Public Shared Function ssAvoidFloatingPointIssues(ByVal dblIn As Double, Optional ByVal intPrecision As Short = 2) As Double
         Dim dblResult As Double = 0
-        Dim dblFloor As Double = Math.Abs(dblIn Mod 1) 'Isolate digits after point
+        Dim dblFraction As Double = Math.Abs(dblIn Mod 1) 'Isolate digits after point
 
         Select Case intPrecision
             Case 1
-                If dblFloor > 0.91 Or dblFloor < 0.09 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
+                If dblFraction > 0.91 Or dblFraction < 0.09 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
             Case 2
-                If dblFloor > 0.991 Or dblFloor < 0.009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
+                If dblFraction > 0.991 Or dblFraction < 0.009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
             Case 3
-                If dblFloor > 0.9991 Or dblFloor < 0.0009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
+                If dblFraction > 0.9991 Or dblFraction < 0.0009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
             Case 4
-                If dblFloor > 0.99991 Or dblFloor < 0.00009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
+                If dblFraction > 0.99991 Or dblFraction < 0.00009 Then dblResult = Convert.ToDouble(Convert.ToInt64(dblIn))
         End Select
 
         ' A 0 result is read as "no snap", so 0.004 is returned as it is. Precisions outside 1 to

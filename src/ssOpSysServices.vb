@@ -387,9 +387,9 @@ Public Class ssOpSysServices
         Dim procs() As Process = Process.GetProcessesByName(strProcessName)
 
         Try
-            Dim procEx1 As IntPtr = procs(0).MainWindowHandle
+            Dim hWndMain As IntPtr = procs(0).MainWindowHandle
 
-            If procEx1 = IntPtr.Zero Then
+            If hWndMain = IntPtr.Zero Then
                 'process is running in the background
                 ShowWindow(procs(0).Handle, ShowWindowEnum.Restore)
             End If

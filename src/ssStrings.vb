@@ -1222,20 +1222,20 @@ NoCapitalise:
         If Microsoft.VisualBasic.Right(strIn, 1) = ";" Then strIn = Microsoft.VisualBasic.Left(strIn, Len(strIn) - 1)
         strIn = Replace(strIn, "'", "''")
 
-        Dim strFirstMidLeft As String
-        Dim strLateralReplace As String
+        Dim strOut As String
+        Dim strSeparator As String
         If strPrefix <> "" Then
-            strFirstMidLeft = "('" & strPrefix & "."
-            strLateralReplace = "','" & strPrefix & "."
+            strOut = "('" & strPrefix & "."
+            strSeparator = "','" & strPrefix & "."
         Else
-            strFirstMidLeft = "('"
-            strLateralReplace = "','"
+            strOut = "('"
+            strSeparator = "','"
         End If
-        strIn = Replace(strIn, ";", strLateralReplace)
-        strFirstMidLeft &= strIn
-        strFirstMidLeft &= "')"
+        strIn = Replace(strIn, ";", strSeparator)
+        strOut &= strIn
+        strOut &= "')"
 
-        Return strFirstMidLeft
+        Return strOut
     End Function
     Public Shared Function GetInClauseFromStringArray(strIn() As String) As String
         Dim strOut As String = ""
