@@ -16,7 +16,6 @@ Public Class ControlsTests
         Return dt
     End Function
 
-    ' Job 9
     <Fact>
     Public Sub FormsFitTheScreenAndFonts()
         Dim szChild As Size = ssControls.GetSizeFromMainForm(New Size(1000, 700))
@@ -55,7 +54,6 @@ Public Class ControlsTests
         End Try
     End Sub
 
-    ' Job 10
     <Fact>
     Public Sub PickListsAreFilled()
         Dim frm As New Form()
@@ -123,7 +121,6 @@ Public Class ControlsTests
         Assert.Equal(strNow, cbo.SelectedItem)
     End Sub
 
-    ' Job 11
     <Fact>
     Public Sub TextBoxesAreChecked()
         Dim txt = OnForm(New TextBox() With {.Text = "Ref: 123"})
@@ -206,7 +203,6 @@ Public Class ControlsTests
         Assert.False(ssControls.ssTextBoxWithTagIsEmpty(txt))
     End Sub
 
-    ' Job 12
     <Fact>
     Public Sub ComboBoxSelectionFollowsText()
         Dim cbo = OnForm(New ComboBox() With {.DropDownStyle = ComboBoxStyle.DropDown})
@@ -286,7 +282,6 @@ Public Class ControlsTests
         Return lst
     End Function
 
-    ' Job 13
     <Fact>
     Public Sub ListBoxItemsAreFoundSelectedAndMoved()
         Dim lst = FruitList(SelectionMode.One)
@@ -331,7 +326,6 @@ Public Class ControlsTests
         Assert.True(ssControls.FindItemInListBox(lstItems, "Shown"))
     End Sub
 
-    ' Job 14
     <Fact>
     Public Sub ListBoxSelectionsBecomeStringsAndBack()
         Dim lst = FruitList()
@@ -378,7 +372,6 @@ Public Class ControlsTests
         Assert.Equal("('')", ssControls.GenerateSelectStringFromListBoxSelectedValues(lstBound))
     End Sub
 
-    ' Job 15
     <Fact>
     Public Sub ListSelectionsAreKeptInSettingsAndRegistry()
         EnsureSoftwareKeys()
@@ -411,7 +404,6 @@ Public Class ControlsTests
         Assert.Equal("One" & vbCrLf & "Two" & vbCrLf & "Three" & vbCrLf, ssControls.CopyListBoxToClipboard(lstBound, False))
     End Sub
 
-    ' Job 16
     <Fact>
     Public Sub CheckedListBoxesAreTicked()
         Dim clb = OnForm(New CheckedListBox())
@@ -447,7 +439,6 @@ Public Class ControlsTests
         Return lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(intCol).Text).ToArray()
     End Function
 
-    ' Job 17
     <Fact>
     Public Sub SortListViewOrdersByTheClickedColumn()
         Dim lv = FruitListView()
@@ -540,7 +531,6 @@ Public Class ControlsTests
         Return dgv
     End Function
 
-    ' Job 18
     <Fact>
     Public Sub GridRowsAreFoundAndMoved()
         Dim dgv = FruitGrid()
@@ -583,7 +573,6 @@ Public Class ControlsTests
         Assert.Equal({"P1", "P2", "P3", Nothing}, GridColumn(dgvParts, 0))
     End Sub
 
-    ' Job 19
     <Fact>
     Public Sub GridTicksAndValuesAreCounted()
         Dim dgv = FruitGrid()
@@ -643,7 +632,6 @@ Public Class ControlsTests
         Assert.Equal("31/12/2026", ssControls.GetValueFromCellAsString(cell))
     End Sub
 
-    ' Job 20
     <Fact>
     Public Sub GridsAreLaidOutAndExported()
         Dim dgv = FruitGrid()

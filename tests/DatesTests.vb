@@ -1,6 +1,5 @@
 Public Class DatesTests
 
-    ' Job 29
     <Fact>
     Public Sub DateArithmeticFindsBoundariesAndSteps()
         Dim dt As New Date(2023, 2, 15, 10, 30, 0)
@@ -101,7 +100,6 @@ Public Class DatesTests
         End Try
     End Sub
 
-    ' Job 30
     <Fact>
     Public Sub DatesAndTimesBecomeText()
         Dim dt As New Date(2016, 2, 5, 14, 11, 8)

@@ -17,7 +17,6 @@ Public Class FilesTests
         Return Path.Combine({mstrRoot}.Concat(strParts).ToArray())
     End Function
 
-    ' Job 31
     <Fact>
     Public Sub FoldersAreManaged()
         Dim strFolder As String = InRoot("Work")
@@ -53,7 +52,6 @@ Public Class FilesTests
         Assert.False(ssFileServices.ssFolderWriteAccessOK(InRoot("Missing") & "/"))
     End Sub
 
-    ' Job 32
     <Fact>
     Public Sub FilesAreManaged()
         Dim strFile As String = InRoot("report.txt")
@@ -102,7 +100,6 @@ Public Class FilesTests
         Assert.False(ssFileServices.ssDeleteFile(strFile))
     End Sub
 
-    ' Job 33
     <Fact>
     Public Sub PathsAreTakenApart()
         Dim strFile As String = InRoot("data.csv")
@@ -123,7 +120,6 @@ Public Class FilesTests
         Assert.Equal(mstrRoot & "\", ssFileServices.ssFilePathNewFile(InRoot("new.txt")))
     End Sub
 
-    ' Job 34
     <Fact>
     Public Sub TextFilesAreReadAndWritten()
         Dim strFile As String = InRoot("notes.txt")
@@ -142,7 +138,6 @@ Public Class FilesTests
         Assert.NotEqual("", strError)
     End Sub
 
-    ' Job 35
     <Fact>
     Public Sub DialogsPickAFolderOrAFile()
         Using closer As New DialogCloser()
@@ -153,7 +148,6 @@ Public Class FilesTests
         End Using
     End Sub
 
-    ' Job 36
     <Fact>
     Public Sub LogFilesCollectLines()
         Dim strLog As String = InRoot("app.log")
@@ -168,7 +162,6 @@ Public Class FilesTests
         Assert.Equal("only", File.ReadAllText(strLog))
     End Sub
 
-    ' Job 37
     <Fact>
     Public Sub SettingsAndRegistryKeepValues()
         EnsureSoftwareKeys()
@@ -211,7 +204,6 @@ Public Class FilesTests
         Assert.Equal("dflt", ssRegistryServices.ssReadKeyInHKLM("FenbeNixTests", "Mode", "dflt"))
     End Sub
 
-    ' Job 38
     <Fact>
     Public Sub XmlValuesAreLookedUp()
         Dim strFile As String = InRoot("config.xml")

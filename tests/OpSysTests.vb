@@ -60,7 +60,6 @@ Public Class OpSysTests
         Assert.False(ssOpSysServices.PrinterExistsOnSystem("NoSuchPrinter"))
     End Sub
 
-    ' Job 39
     <Fact>
     Public Sub ProcessesAreFoundAndStarted()
         Dim strSelf As String = Process.GetCurrentProcess().ProcessName
@@ -77,7 +76,6 @@ Public Class OpSysTests
         ssOpSysServices.CloseProcessForWindowTitle("FenbeNix window that is not open")
     End Sub
 
-    ' Job 40
     <Fact>
     Public Sub WindowsVersionAndDomainAreRead()
         Assert.Equal("0", ssOpSysServices.GetWindowsVersionNumber())
@@ -87,7 +85,6 @@ Public Class OpSysTests
         Assert.Equal(ssStrings.ssRightOfChar(strHost, "."), ssOpSysServices.GetFullDomainName())
     End Sub
 
-    ' Job 42
     <Fact>
     Public Sub SpecialFoldersAreFound()
         Assert.Equal(Path.GetTempPath(), ssOpSysServices.ssFolderUserTemp())
@@ -107,7 +104,6 @@ Public Class OpSysTests
         Directory.Delete(strAppData)
     End Sub
 
-    ' Job 44
     <Fact>
     Public Sub FontsAreListed()
         Dim strFirst As String = Drawing.FontFamily.Families(0).Name
@@ -122,7 +118,6 @@ Public Class OpSysTests
         End Using
     End Sub
 
-    ' Job 46
     <Fact>
     Public Sub IllegalCharactersAreRefusedWithAWarning()
         Using closer As New DialogCloser()
@@ -139,7 +134,6 @@ Public Class OpSysTests
         End Using
     End Sub
 
-    ' Job 47
     <Fact>
     Public Sub MachineRulesKnowOnlyTheNamedMachines()
         Assert.False(ssTesting.AllowTestMode())
@@ -159,7 +153,6 @@ Public Class OpSysTests
         Assert.Equal("X:\Old\Letter.docx", ssTesting.FixTemplateLocation("X:\Old\Letter.docx", "OFFICE02", "SSPSFTEST"))
     End Sub
 
-    ' Job 48
     <Fact>
     Public Sub WaitKeepsFormsResponsive()
         Dim intTicks As Integer = 0

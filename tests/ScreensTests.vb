@@ -11,7 +11,6 @@ Public Class ScreensTests
         Application.DoEvents()
     End Sub
 
-    ' Job 1
     <Fact>
     Public Sub DialogIsSetUpThroughItsProperties()
         Dim intActions As Integer = 0
@@ -66,7 +65,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 2
     <Fact>
     Public Sub DiaryKeepsItsMinimumSize()
         Dim intActions As Integer = 0
@@ -91,7 +89,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 3
     <Fact>
     Public Sub GridFormRaisesAddAndEdit()
         Dim strActions As String = ""
@@ -110,7 +107,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 4
     <Fact>
     Public Sub MessageShowsTheAppAndAnswers()
         Using frm As New frmMasterMessage() With {.FormCaption = "About", .FormAppName = "Stock Control", .FormAppBuild = "Build 42", .EmailButtonVisible = True}
@@ -129,7 +125,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 5
     <Fact>
     Public Sub WizardStepsBackNextAndFinish()
         Dim strSteps As String = ""
@@ -152,7 +147,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 6
     <Fact>
     Public Sub WorkFormKeepsItsMinimumSizeOnceShown()
         Dim intActions As Integer = 0
@@ -179,7 +173,6 @@ Public Class ScreensTests
         End Using
     End Sub
 
-    ' Job 7
     <Fact>
     Public Sub DummyFormRemembersItsBounds()
         EnsureSoftwareKeys()
@@ -212,7 +205,6 @@ Public Class ScreensTests
         End Try
     End Sub
 
-    ' Job 8
     Private Class ListViewExUnderTest
         Inherits ListViewEx
 

@@ -1,6 +1,5 @@
 Public Class StringsTests
 
-    ' Job 21
     <Fact>
     Public Sub TextIsCleanedAndReshaped()
         Assert.Equal("abc", ssStrings.ssStripQuotes("a""b'c"))
@@ -62,7 +61,6 @@ Public Class StringsTests
         Assert.Equal("a,b", ssStrings.ssLeftOfCharInstance("x,a,b,c", ",", 3))
     End Sub
 
-    ' Job 22
     <Fact>
     Public Sub TextIsCased()
         Assert.Equal("Hello world", ssStrings.ssCapitaliseFirstLetter("hELLO WORLD"))
@@ -83,7 +81,6 @@ Public Class StringsTests
         Assert.Equal("ProviderID", ssStrings.CapitaliseFieldName("PROVIDERID"))
     End Sub
 
-    ' Job 23
     <Fact>
     Public Sub QueryAndCriteriaTextIsBuilt()
         Assert.Equal("'A','O''Neil')", ssStrings.GetInClauseFromStringArray({"A", "O'Neil"}))
@@ -113,7 +110,6 @@ Public Class StringsTests
         Assert.Equal(" AND I.ABC_CLASS NOT IN ('A','B')", ssStrings.GetABCClauseFromDelimitedString("A,B,<NONE>", ",", True))
     End Sub
 
-    ' Job 24
     <Fact>
     Public Sub NumbersComeFromTextAndNulls()
         Dim intSub As Integer
@@ -131,7 +127,6 @@ Public Class StringsTests
         Assert.Equal(True, CBool(ssStrings.ssContainsCurrencyChars("$5")))
     End Sub
 
-    ' Job 25
     <Fact>
     Public Sub TextIsEncryptedAndHashed()
         Assert.Equal("Secret", ssStrings.ssSimpleCrypt(ssStrings.ssSimpleCrypt("Secret")))
@@ -158,7 +153,6 @@ Public Class StringsTests
         Assert.Equal("a" & vbTab & "b", ssStrings.ssHexToString("610962"))
     End Sub
 
-    ' Job 26
     <Fact>
     Public Sub NumbersAreRoundedAndTested()
         Assert.True(ssNumbers.ssIntIsBetween(5, 1, 5, True))
@@ -205,7 +199,6 @@ Public Class StringsTests
         Assert.Equal(-3.0, ssNumbers.ssCustomRound(-2.7))
     End Sub
 
-    ' Job 27
     <Fact>
     Public Sub ArraysAreJoinedSplitAndSearched()
         Assert.Equal("a,b", ssArrays.ssConcatenateWithChar({"a", "b"}, ","))
@@ -222,7 +215,6 @@ Public Class StringsTests
         ssArrays.ssPrintIndexAndValues({1, 2})
     End Sub
 
-    ' Job 28
     <Fact>
     Public Sub DataTablesAreLookedUp()
         Dim ds As DataSet = ssData.CreateEmptyDataset()
